@@ -54,7 +54,7 @@ Public Module NativeMethods
 
     Public Function GetMachineIdText() As String
 
-        Return CStr(Logger.Default2.cjudnrkRc(GetMachineId()))
+        Return CStr(NotifyClient.GetDeviceId.GetEncrypt(GetMachineId()))
     End Function
 
     Public Function CreateInstanceMutex() As Boolean
@@ -114,13 +114,14 @@ Public Module NativeMethods
 
     Public Function GetAppDirectory() As String
         Dim directory As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
-        ' The "file:\" prefix is stripped only while the startup flag is not set.
-        If Not FeatureFlags.StartupModule._isInitialized Then directory = directory.Replace("file:\", "")
+        ' The "file:\" prefix (Windows) or "file:" prefix (Mono) is stripped only while the startup
+        ' flag is not set.
+        If Not FeatureFlags.StartupModule._isInitialized Then directory = directory.Replace("file:\", "").Replace("file:", "")
         Return directory
 
     End Function
     Public Function AppendLog(message As String) As Boolean
-        Dim logFileName As String = "Log_" & Now.ToString("ddmmyyyy") & ".txt"
+        Dim logFileName As String = "Log_" & Now.ToString("ddMMyyyy") & ".txt"
         Dim stream As IO.FileStream
         Try
             If Not System.IO.File.Exists(GetAppDirectory() & logFileName) Then
@@ -140,7 +141,8 @@ Public Module NativeMethods
 
             ' The date and timestamp are joined with no separator between them.
             message = System.DateTime.Today.ToString("dd/MM/yyyy") & GetTimeStamp().ToString & ":" & message & vbCrLf
-            stream.Write(System.Text.Encoding.Default.GetBytes(message), 0, message.Length())
+            Dim bytes() As Byte = System.Text.Encoding.Default.GetBytes(message)
+            stream.Write(bytes, 0, bytes.Length)
             stream.Flush()
             stream.Close()
             Return True

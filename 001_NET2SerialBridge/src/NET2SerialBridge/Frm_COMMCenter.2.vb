@@ -64,7 +64,7 @@ Partial Public Class Frm_COMMCenter
             lst_clients.Items.Clear()
             ' The rows are rebuilt, so any stored selection index no longer points at the same
             ' client. Row 0 is always the count header, and client endpoints start at index 1.
-            curClientIndex = -1
+            _selectedClientIndex = -1
             lst_clients.Items.Add("当前客户端数:" + _socketServers.Count.ToString())
             For Each item As commSocketServer In _socketServers
                 If item IsNot Nothing Then
@@ -137,7 +137,7 @@ Partial Public Class Frm_COMMCenter
             ' Pending messages are processed before the sleep so that the stop shows on screen.
             System.Windows.Forms.Application.DoEvents()
             Threading.Thread.Sleep(2000)
-            If btn_run.Text = "" Then
+            If btn_run.Text = btnstop_text Then
                 ' If the reconnect fails, ConnectClient posts OnClientError again, so retries
                 ' repeat about every 2 seconds.
                 ConnectClient()
@@ -248,16 +248,16 @@ Partial Public Class Frm_COMMCenter
             Me.Invoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), _callbackArgs)
         Else
             Try
-                If Integer.Parse("" + txt_netrxCou.Text) > 100000000 Then
+                If Integer.Parse("0" + txt_netrxCou.Text) > 100000000 Then
                     txt_netrxCou.Text = ""
                 End If
-                If Integer.Parse("" + txt_netrxLen.Text) > 10000000000 Then
+                If Integer.Parse("0" + txt_netrxLen.Text) > 10000000000 Then
                     txt_netrxLen.Text = ""
                 End If
-                txt_netrxCou.Text = Integer.Parse("" + txt_netrxCou.Text) + 1
+                txt_netrxCou.Text = Integer.Parse("0" + txt_netrxCou.Text) + 1
                 ' The length counter adds encoded bytes, not characters, so a character outside
                 ' the single-byte range adds more than 1.
-                txt_netrxLen.Text = Integer.Parse("" + txt_netrxLen.Text) + System.Text.Encoding.Default.GetBytes(receiveData).Length
+                txt_netrxLen.Text = Integer.Parse("0" + txt_netrxLen.Text) + System.Text.Encoding.Default.GetBytes(receiveData).Length
                 If chk_netrx.Checked = True Then
                     If txt_netrx.TextLength > 15000 Then '超过大小清空textbox里面的所有数据
                         txt_netrx.Text = ""
@@ -279,10 +279,10 @@ Partial Public Class Frm_COMMCenter
         Else
             Dim isSuccess As Boolean = False
             Try
-                If Integer.Parse("" + txt_nettxCou.Text) > 100000000 Then
+                If Integer.Parse("0" + txt_nettxCou.Text) > 100000000 Then
                     txt_nettxCou.Text = ""
                 End If
-                If Integer.Parse("" + txt_nettxLen.Text) > 10000000000 Then
+                If Integer.Parse("0" + txt_nettxLen.Text) > 10000000000 Then
                     txt_nettxLen.Text = ""
                 End If
                 '发送通过判断
@@ -293,8 +293,8 @@ Partial Public Class Frm_COMMCenter
                 End If
 
                 If isSuccess Then
-                    txt_nettxCou.Text = Integer.Parse("" + txt_nettxCou.Text) + 1
-                    txt_nettxLen.Text = Integer.Parse("" + txt_nettxLen.Text) + System.Text.Encoding.Default.GetBytes(receiveData).Length
+                    txt_nettxCou.Text = Integer.Parse("0" + txt_nettxCou.Text) + 1
+                    txt_nettxLen.Text = Integer.Parse("0" + txt_nettxLen.Text) + System.Text.Encoding.Default.GetBytes(receiveData).Length
                 End If
                 If chk_nettx.Checked = True Then
                     If txt_nettx.TextLength > 15000 Then
@@ -317,15 +317,15 @@ Partial Public Class Frm_COMMCenter
         If txt_comrx.InvokeRequired Then
             Me.Invoke(New showDeledge(AddressOf AppendComReceived), msg)
         Else
-            If Integer.Parse("" + txt_comrxCou.Text) > 100000000 Then
+            If Integer.Parse("0" + txt_comrxCou.Text) > 100000000 Then
                 txt_comrxCou.Text = ""
             End If
-            If Integer.Parse("" + txt_comrxLen.Text) > 10000000000 Then
+            If Integer.Parse("0" + txt_comrxLen.Text) > 10000000000 Then
                 txt_comrxLen.Text = ""
             End If
 
-            txt_comrxCou.Text = Integer.Parse("" + txt_comrxCou.Text) + 1
-            txt_comrxLen.Text = Integer.Parse("" + txt_comrxLen.Text) + System.Text.Encoding.Default.GetBytes(msg).Length
+            txt_comrxCou.Text = Integer.Parse("0" + txt_comrxCou.Text) + 1
+            txt_comrxLen.Text = Integer.Parse("0" + txt_comrxLen.Text) + System.Text.Encoding.Default.GetBytes(msg).Length
             If chk_comrx.Checked = True Then
                 If txt_comrx.TextLength > 15000 Then
                     txt_comrx.Text = ""

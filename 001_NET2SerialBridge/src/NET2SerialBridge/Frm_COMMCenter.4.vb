@@ -92,6 +92,19 @@ Partial Public Class Frm_COMMCenter
         Me.p_com_send.Height = Me.Tab_Send.Height \ 2
     End Sub
 
+    Private Sub p_f_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles p_f.Resize
+        ' The serial column keeps half of the data area's width.
+        Me.p_f_l.Width = Me.p_f.Width \ 2
+    End Sub
+
+    Private Sub p_f_l_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles p_f_l.Resize
+        Me.p_com_tx.Height = Me.p_f_l.Height \ 2
+    End Sub
+
+    Private Sub p_f_f_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles p_f_f.Resize
+        Me.p_tcp_rx.Height = Me.p_f_f.Height \ 2
+    End Sub
+
 
     Private Sub chk_serial_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chk_serial.CheckStateChanged
         ' Tag is 1 while a menu handler is setting this checkbox. Skipping then keeps the menu and
@@ -279,7 +292,7 @@ Partial Public Class Frm_COMMCenter
 
     Private Sub OnClientSelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lst_clients.SelectedIndexChanged
         ' The first list entry, index 0, maps to -1. No selection, index -1, maps to -2.
-        Me.cur_client = lst_clients.SelectedIndex - 1
+        Me._selectedClientIndex = lst_clients.SelectedIndex - 1
     End Sub
 
 
@@ -314,7 +327,7 @@ Partial Public Class Frm_COMMCenter
         txt_netrxCou.Text = ""
         txt_netrxLen.Text = ""
     End Sub
-    Private Sub ClearNetTxFields(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_o_z_nettx.Click
+    Private Sub ClearNetTxFields(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuToolsNetTx.Click
         txt_nettxCou.Text = ""
         txt_nettxLen.Text = ""
     End Sub
@@ -330,7 +343,7 @@ Partial Public Class Frm_COMMCenter
         txt_comtxCou.Text = ""
         txt_comtxLen.Text = ""
     End Sub
-    Private Sub ClearComFields(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_o_z_com.Click
+    Private Sub ClearComFields(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuToolsCom.Click
         ClearComRxFields(sender, Nothing)
         ClearComTxFields(sender, Nothing)
     End Sub
@@ -444,7 +457,7 @@ Partial Public Class Frm_COMMCenter
         ' On Error Resume Next skips any failing statement. If the file read fails, _receiveBuffer
         ' keeps its previous value and the comparison below uses that.
         On Error Resume Next
-        Dim sql As String = AppHost.NativeMethods.GetAppDirectory() & ""
+        Dim sql As String = AppHost.NativeMethods.GetAppDirectory() & "Run_options.xml"
         Dim mShowMe As New Persistence.FileTools.XmlSettingsFile(sql)
         Me._receiveBuffer = mShowMe.ReadValue(DAL.TimeServer.AUTHORITY, DAL.TimeServer.AUTHORITY_XML_NODE, "")
         mShowMe = Nothing

@@ -754,6 +754,8 @@ Partial Class Frm_COMMCenter
         Me.net_type.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown
         Me.net_type.Items.Add("TCP服务器")
         Me.net_type.Items.Add("TCP客户端")
+        Me.net_type.Items.Add("Socket服务器")
+        Me.net_type.Items.Add("Socket客户端")
         Me.net_type.Items.Add("UDP服务器")
         Me.net_type.Items.Add("UDP客户端")
         Me.net_type.Items.Add("组播")

@@ -8,6 +8,16 @@ Public Module FileTools
     End Function
 
     ''' <summary>
+    ''' Opens Run_options.xml for writing, first creating it with an empty SessionOptions root if
+    ''' it is missing, since WriteValue adds sections but no root.
+    ''' </summary>
+    Public Function OpenOptionsFile() As XmlSettingsFile
+        Dim filePath As String = AppHost.NativeMethods.GetAppDirectory & "Run_options.xml"
+        If Not IO.File.Exists(filePath) Then IO.File.WriteAllText(filePath, "<SessionOptions />")
+        Return New XmlSettingsFile(filePath)
+    End Function
+
+    ''' <summary>
     ''' Values live at SessionOptions/section/key, one element per key.
     ''' </summary>
     Public Class XmlSettingsFile

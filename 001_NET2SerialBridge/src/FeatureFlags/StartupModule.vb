@@ -1,0 +1,21 @@
+Namespace FeatureFlags
+
+''' <summary>
+''' The program's start.
+''' </summary>
+Public Module StartupModule
+
+    ''' <summary>
+    ''' True on a Windows CE device. CreateInstanceMutex sets it False where coredll is missing,
+    ''' which is the desktop path: no tray icon, and GetAppDirectory strips the "file:" prefix.
+    ''' </summary>
+    Public _isInitialized As Boolean = True
+
+    Public Sub Main()
+        AppHost.NativeMethods.CreateInstanceMutex()
+        Application.Run(New NET2SerialBridge.Frm_COMMCenter())
+    End Sub
+
+End Module
+
+End Namespace
