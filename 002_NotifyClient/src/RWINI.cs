@@ -41,6 +41,8 @@ namespace NotifyClient
             // Append mode, so existing content is kept and the text goes at the end.
             FileStream fs=new FileStream(path,FileMode.Append);
             StreamWriter oc1=new StreamWriter(fs,System.Text.Encoding.Default);
+            // Lines end in "\r\n" on every platform, as GetValueForKeyInSection splits them.
+            oc1.NewLine = "\r\n";
             oc1.BaseStream.Seek(0, SeekOrigin.End);
             oc1.WriteLine(value);
             oc1.Flush();
@@ -53,6 +55,7 @@ namespace NotifyClient
             // Rewrites the whole file, trimming every line and dropping blank ones.
             FileStream fs=new FileStream(path,FileMode.Truncate);
              StreamWriter oc1 = new StreamWriter(fs, System.Text.Encoding.Default);
+            oc1.NewLine = "\r\n";
             oc1.BaseStream.Seek(0, SeekOrigin.Begin);
             for (int i = 0; i < value.Length;i++ )
             if(value[i].Trim()!="")

@@ -47,7 +47,7 @@ Partial Public Class Frm_COMMCenter
         If Listener IsNot Nothing Then Listener.Stop()
         If SocListener IsNot Nothing Then SocListener.Close()
         For Each server As commTCPServer In _tcpServers
-            server.aclient.Close()
+            server.aclient.Client.Close()
         Next
         _tcpServers.Clear()
         For Each server As commSocketServer In _socketServers
@@ -65,7 +65,7 @@ Partial Public Class Frm_COMMCenter
     End Sub
 
     Private Sub StopPeerSession() 'TCP客户端
-        If _tcpClientSocket IsNot Nothing Then _tcpClientSocket.Close()
+        If _tcpClientSocket IsNot Nothing Then _tcpClientSocket.Client.Close()
         _tcpClientSocket = Nothing
         _tcpClientHandler = Nothing
     End Sub

@@ -61,19 +61,19 @@ Public MustInherit Class commLink
     Private Sub ReadLoop()
         Dim buffer(8191) As Byte
         Dim sender As EndPoint = Nothing
+        Dim msg As String
         Try
             Do
                 Dim count As Integer = ReadChunk(buffer, sender)
-                If count = 0 Then
-                    OnFailed(RemoteEndPoint.ToString() & "已断开连接")
-                    Exit Do
-                End If
+                If count = 0 Then Exit Do
                 OnReceived(sender.ToString(), Encoding.Default.GetString(buffer, 0, count))
             Loop
+            msg = RemoteEndPoint.ToString() & "已断开连接"
         Catch ex As Exception
-            ' A socket that the form closed ends the reader quietly.
-            If Not ClosedHere() Then OnFailed(RemoteEndPoint.ToString() & "连接出错：" & ex.Message)
+            msg = RemoteEndPoint.ToString() & "连接出错：" & ex.Message
         End Try
+        ' A socket that the form closed ends the reader quietly.
+        If Not ClosedHere() Then OnFailed(msg)
     End Sub
 
     Private Function ClosedHere() As Boolean

@@ -1,0 +1,116 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports System.IO.Ports
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Text
+Imports NET2SerialBridge
+
+Public Class ConnectionTests
+
+    ''' <summary>
+    ''' Starts the form in mode with a peer that the test plays, and returns how the peer sends.
+    ''' </summary>
+    Private Function Connect(ByVal form As Frm_COMMCenter, ByVal mode As String) As Action(Of String)
+        Dim port As Integer = NextPort()
+        Select Case mode
+            Case "UDP服务器"
+                Dim udp As UdpClient = UdpPeer(port)
+                Start(form, mode, "127.0.0.2", port)
+                Return Sub(text) SendToForm(udp, port, text)
+            Case "TCP客户端", "Socket客户端"
+                Dim listener As New TcpListener(IPAddress.Loopback, port)
+                listener.Start()
+                Start(form, mode, "127.0.0.1", port)
+                Dim accepted As Socket = listener.AcceptSocket()
+                listener.Stop()
+                Return Sub(text) accepted.Send(Encoding.Default.GetBytes(text))
+            Case Else
+                Start(form, mode, "127.0.0.1", port)
+                Dim client As New TcpClient("127.0.0.1", port)
+                WaitFor(Function() form.lst_clients.Items.Count = 2)
+                Return Sub(text) client.Client.Send(Encoding.Default.GetBytes(text))
+        End Select
+    End Function
+
+    <Theory>
+    <InlineData("TCP服务器")>
+    <InlineData("TCP客户端")>
+    <InlineData("Socket服务器")>
+    <InlineData("Socket客户端")>
+    <InlineData("UDP服务器")>
+    Public Sub TextFromThePeerShowsInTcpReceivedWithItsCountAndLength(ByVal mode As String)
+        WithForm(Sub(form)
+                     form.chk_netrx.Checked = True
+                     Dim send As Action(Of String) = Connect(form, mode)
+                     send("hello")
+                     WaitFor(Function() form.txt_netrxCou.Text = "1")
+                     Assert.Equal("5", form.txt_netrxLen.Text)
+                     Assert.Contains("hello", form.txt_netrx.Text)
+                     send("第二")
+                     WaitFor(Function() form.txt_netrxCou.Text = "2")
+                     Assert.Equal((5 + Encoding.Default.GetByteCount("第二")).ToString(), form.txt_netrxLen.Text)
+                     ' The newest text stands first.
+                     Assert.True(form.txt_netrx.Text.IndexOf("第二") < form.txt_netrx.Text.IndexOf("hello"))
+                 End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("TCP服务器")>
+    <InlineData("Socket服务器")>
+    Public Sub ASecondPeerJoinsTheClientListAndAPeerThatLeavesIsDropped(ByVal mode As String)
+        WithForm(Sub(form)
+                     Dim port As Integer = NextPort()
+                     Start(form, mode, "127.0.0.1", port)
+                     Dim first As New TcpClient("127.0.0.1", port)
+                     WaitFor(Function() form.lst_clients.Items.Count = 2)
+                     Dim second As New TcpClient("127.0.0.1", port)
+                     WaitFor(Function() form.lst_clients.Items.Count = 3)
+                     Assert.EndsWith("2", form.lst_clients.Items(0).ToString())
+                     Assert.Contains(second.Client.LocalEndPoint.ToString(), form.lst_clients.Items.Cast(Of String)())
+                     Dim firstName As String = first.Client.LocalEndPoint.ToString()
+                     Assert.Contains(firstName, form.lst_clients.Items.Cast(Of String)())
+                     first.Close()
+                     WaitFor(Function() form.lst_clients.Items.Count = 2)
+                     Assert.EndsWith("1", form.lst_clients.Items(0).ToString())
+                     Assert.DoesNotContain(firstName, form.lst_clients.Items.Cast(Of String)())
+                     second.Close()
+                 End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A socat pty pair stands in for the serial device; the test run preloads stubs/ptymodem.c.
+    ''' </summary>
+    <Fact>
+    Public Sub CommSerialCarriesTextBothWaysOverThePtyPair()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "pty" & NextPort())
+        Directory.CreateDirectory(folder)
+        Dim socat As Process = Process.Start("socat", "pty,raw,echo=0,link=" & folder & "/ttyA pty,raw,echo=0,link=" & folder & "/ttyB")
+        Try
+            WaitFor(Function() File.Exists(folder & "/ttyA") AndAlso File.Exists(folder & "/ttyB"))
+            Using port As New SerialPort(folder & "/ttyA"), other As New SerialPort(folder & "/ttyB")
+                port.Open()
+                other.Open()
+                Dim link As New communication.commSerial(port, Nothing, 300)
+                Dim sent As String = Nothing
+                Dim received As String = Nothing
+                AddHandler link.dataSend, Sub(client, text) sent = text
+                AddHandler link.dataReceived, Sub(client, text) received = text
+                link.SendMessage("ping")
+                Assert.Equal("ping", sent)
+                WaitFor(Function() other.BytesToRead = 4)
+                Assert.Equal("ping", other.ReadExisting())
+                ' The second half arrives within readSleep, so the frame comes back whole.
+                other.Write("po")
+                Pump(100)
+                other.Write("ng")
+                WaitFor(Function() received IsNot Nothing)
+                Assert.Equal("pong", received)
+            End Using
+        Finally
+            socat.Kill()
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+End Class
