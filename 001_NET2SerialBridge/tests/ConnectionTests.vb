@@ -74,7 +74,11 @@ Public Class ConnectionTests
                      WaitFor(Function() form.lst_clients.Items.Count = 2)
                      Assert.EndsWith("1", form.lst_clients.Items(0).ToString())
                      Assert.DoesNotContain(firstName, form.lst_clients.Items.Cast(Of String)())
-                     second.Close()
+                     ' 停 止 closes the peers' links and the listener.
+                     form.btn_run.PerformClick()
+                     WaitFor(Function() second.Client.Poll(0, SelectMode.SelectRead))
+                     Assert.Equal(0, second.Client.Receive(New Byte(0) {}))
+                     Assert.Throws(Of SocketException)(Function() New TcpClient("127.0.0.1", port))
                  End Sub)
     End Sub
 

@@ -40,10 +40,10 @@ Friend Module FormDriver
     End Sub
 
     ''' <summary>
-    ''' Sets the network mode, address and port, and presses 运 行.
+    ''' Picks the network mode from its list, sets the address and port, and presses 运 行.
     ''' </summary>
     Friend Sub Start(ByVal form As Frm_COMMCenter, ByVal mode As String, ByVal ip As String, ByVal port As Integer)
-        form.net_type.Text = mode
+        form.net_type.SelectedIndex = form.net_type.Items.IndexOf(mode)
         form.net_ip.Text = ip
         form.net_port.Text = port.ToString()
         form.btn_run.PerformClick()

@@ -84,6 +84,10 @@ Public Class FormTests
                          Start(form, "UDP服务器", "127.0.0.2", port)
                          SendToForm(peer, port, "abc")
                          WaitFor(Function() form.txt_netrxCou.Text = "1")
+                         ' 诊断 → TCP发出的数据框 empties the sent counters only.
+                         form.MenuToolsNetTx.PerformClick()
+                         Assert.Equal("", form.txt_nettxCou.Text)
+                         Assert.Equal("1", form.txt_netrxCou.Text)
                          form.MI_o_z_netcom.PerformClick()
                          For Each counter As TextBox In {form.txt_netrxCou, form.txt_netrxLen, form.txt_nettxCou, form.txt_nettxLen,
                                                          form.txt_comrxCou, form.txt_comrxLen, form.txt_comtxCou, form.txt_comtxLen}
@@ -120,6 +124,26 @@ Public Class FormTests
                      Assert.True(form.seri_viewHEX.Checked)
                      Assert.False(form.seri_viewAscii.Checked)
                      Assert.True(form.net_rx2tx.Checked)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheRawSocketClientReconnectsAfterThePeerCloses()
+        WithForm(Sub(form)
+                     Dim port As Integer = NextPort()
+                     Dim listener As New TcpListener(IPAddress.Loopback, port)
+                     listener.Start()
+                     Try
+                         Start(form, "Socket客户端", "127.0.0.1", port)
+                         listener.AcceptSocket().Close()
+                         WaitFor(Function() listener.Pending())
+                         Dim again As Socket = listener.AcceptSocket()
+                         Assert.Equal(again.RemoteEndPoint.ToString(), form.lst_clients.Items(0).ToString())
+                         form.btn_run.PerformClick()
+                         again.Close()
+                     Finally
+                         listener.Stop()
+                     End Try
                  End Sub)
     End Sub
 

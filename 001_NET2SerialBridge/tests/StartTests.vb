@@ -25,4 +25,12 @@ Public Class StartTests
         Assert.True(countdown)
     End Sub
 
+    <Fact>
+    Public Sub TheLogTakesWholeLinesInTheDaysFile()
+        AppHost.NativeMethods.CreateInstanceMutex()
+        Dim logFile As String = AppHost.NativeMethods.GetAppDirectory() & "Log_" & Now.ToString("ddMMyyyy") & ".txt"
+        Assert.True(AppHost.NativeMethods.AppendLog("串口已打开 ok"))
+        Assert.EndsWith(":串口已打开 ok", File.ReadAllLines(logFile).Last())
+    End Sub
+
 End Class
