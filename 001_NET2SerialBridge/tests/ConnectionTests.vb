@@ -82,34 +82,59 @@ Public Class ConnectionTests
                  End Sub)
     End Sub
 
+    <Theory>
+    <InlineData("TCP服务器")>
+    <InlineData("Socket服务器")>
+    Public Sub WhatAPeerSendsAtOnceOnConnectingShowsInTcpReceived(ByVal mode As String)
+        WithForm(Sub(form)
+                     form.chk_netrx.Checked = True
+                     Dim port As Integer = NextPort()
+                     Start(form, mode, "127.0.0.1", port)
+                     Dim peers As New List(Of TcpClient)
+                     For i As Integer = 0 To 7
+                         Dim text As String = "m" & i
+                         peers.Add(New TcpClient("127.0.0.1", port))
+                         peers(i).Client.Send(Encoding.Default.GetBytes(text))
+                         WaitFor(Function() form.txt_netrx.Text.Contains(text))
+                     Next
+                     ' The peers stay open until 停 止 has closed their links, so none is seen leaving.
+                     form.btn_run.PerformClick()
+                     GC.KeepAlive(peers)
+                 End Sub)
+    End Sub
+
     ''' <summary>
     ''' A socat pty pair stands in for the serial device; the test run preloads stubs/ptymodem.c.
+    ''' 停止位 is left blank, the one text that matches a stop-bit entry while their names are hidden.
     ''' </summary>
     <Fact>
-    Public Sub CommSerialCarriesTextBothWaysOverThePtyPair()
+    Public Sub TheSerialBridgeCarriesTextBetweenThePortAndTheUdpPeer()
         Dim folder As String = Path.Combine(Path.GetTempPath(), "pty" & NextPort())
         Directory.CreateDirectory(folder)
         Dim socat As Process = Process.Start("socat", "pty,raw,echo=0,link=" & folder & "/ttyA pty,raw,echo=0,link=" & folder & "/ttyB")
         Try
             WaitFor(Function() File.Exists(folder & "/ttyA") AndAlso File.Exists(folder & "/ttyB"))
-            Using port As New SerialPort(folder & "/ttyA"), other As New SerialPort(folder & "/ttyB")
-                port.Open()
+            Using other As New SerialPort(folder & "/ttyB")
                 other.Open()
-                Dim link As New communication.commSerial(port, Nothing, 300)
-                Dim sent As String = Nothing
-                Dim received As String = Nothing
-                AddHandler link.dataSend, Sub(client, text) sent = text
-                AddHandler link.dataReceived, Sub(client, text) received = text
-                link.SendMessage("ping")
-                Assert.Equal("ping", sent)
-                WaitFor(Function() other.BytesToRead = 4)
-                Assert.Equal("ping", other.ReadExisting())
-                ' The second half arrives within readSleep, so the frame comes back whole.
-                other.Write("po")
-                Pump(100)
-                other.Write("ng")
-                WaitFor(Function() received IsNot Nothing)
-                Assert.Equal("pong", received)
+                WithForm(Sub(form)
+                             Dim port As Integer = NextPort()
+                             Using peer As UdpClient = UdpPeer(port)
+                                 form.chk_comrx.Checked = True
+                                 form.seri_port.Text = folder & "/ttyA"
+                                 form.seri_stopbits.Text = ""
+                                 form.seri_ReadSleep.Text = "300"
+                                 Start(form, "UDP服务器", "127.0.0.2", port)
+                                 ' The second half arrives within 延时, so the frame goes on whole.
+                                 other.Write("po")
+                                 Pump(100)
+                                 other.Write("ng")
+                                 Assert.Equal("pong", Receive(peer))
+                                 WaitFor(Function() form.txt_comrx.Text.Contains("pong"))
+                                 SendToForm(peer, port, "ping")
+                                 WaitFor(Function() other.BytesToRead = 4)
+                                 Assert.Equal("ping", other.ReadExisting())
+                             End Using
+                         End Sub)
             End Using
         Finally
             socat.Kill()

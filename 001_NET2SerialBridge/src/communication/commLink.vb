@@ -16,8 +16,11 @@ Public MustInherit Class commLink
     ''' </summary>
     Public ReadOnly RemoteEndPoint As EndPoint
 
+    Public Event dataReceived(ByVal remote As String, ByVal data As String)
+
     ''' <summary>
-    ''' Starts the reader at once: the socket comes connected, or bound for UDP.
+    ''' Starts the reader at once: the socket comes connected, or bound for UDP. The form attaches
+    ''' its handlers only after New returns, so the reader reads nothing until dataReceived has one.
     ''' </summary>
     Protected Sub New(ByVal socket As Socket, ByVal remote As EndPoint)
         _socket = socket
@@ -51,8 +54,6 @@ Public MustInherit Class commLink
         End Try
     End Function
 
-    Protected MustOverride Sub OnReceived(ByVal sender As String, ByVal data As String)
-
     ''' <summary>
     ''' The peer closed the link or the link failed; msg names the peer.
     ''' </summary>
@@ -62,11 +63,14 @@ Public MustInherit Class commLink
         Dim buffer(8191) As Byte
         Dim sender As EndPoint = Nothing
         Dim msg As String
+        Do While dataReceivedEvent Is Nothing
+            Thread.Sleep(1)
+        Loop
         Try
             Do
                 Dim count As Integer = ReadChunk(buffer, sender)
                 If count = 0 Then Exit Do
-                OnReceived(sender.ToString(), Encoding.Default.GetString(buffer, 0, count))
+                RaiseEvent dataReceived(sender.ToString(), Encoding.Default.GetString(buffer, 0, count))
             Loop
             msg = RemoteEndPoint.ToString() & "已断开连接"
         Catch ex As Exception

@@ -31,6 +31,10 @@ Public Class commSerial
     End Sub
 
     Private Sub ReadLoop()
+        ' The form attaches its handlers only after New returns: nothing is read before that.
+        Do While dataReceivedEvent Is Nothing
+            Thread.Sleep(1)
+        Loop
         Try
             Do While _port.IsOpen
                 If _port.BytesToRead = 0 Then

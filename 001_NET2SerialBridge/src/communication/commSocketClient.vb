@@ -9,7 +9,6 @@ Namespace communication
 Public Class commSocketClient
     Inherits commLink
 
-    Public Event dataReceived(ByVal remote As String, ByVal data As String)
     Public Event dataSend(ByVal remote As String, ByVal success As Boolean, ByVal data As String)
     Public Event ErrorPro(ByVal msg As String)
 
@@ -23,10 +22,6 @@ Public Class commSocketClient
 
     Public Sub SendMessage(ByVal text As String)
         RaiseEvent dataSend(RemoteEndPoint.ToString(), SendText(text), text)
-    End Sub
-
-    Protected Overrides Sub OnReceived(ByVal sender As String, ByVal data As String)
-        RaiseEvent dataReceived(sender, data)
     End Sub
 
     Protected Overrides Sub OnFailed(ByVal msg As String)

@@ -10,7 +10,6 @@ Public Class commTCPServer
 
     Public aclient As TcpClient
 
-    Public Event dataReceived(ByVal remote As String, ByVal data As String)
     Public Event dataSend(ByVal remote As String, ByVal data As String)
     Public Event removeClient(ByVal client As commTCPServer, ByVal msg As String)
 
@@ -21,10 +20,6 @@ Public Class commTCPServer
 
     Public Sub SendMessage(ByVal text As String)
         If SendText(text) Then RaiseEvent dataSend(RemoteEndPoint.ToString(), text)
-    End Sub
-
-    Protected Overrides Sub OnReceived(ByVal sender As String, ByVal data As String)
-        RaiseEvent dataReceived(sender, data)
     End Sub
 
     Protected Overrides Sub OnFailed(ByVal msg As String)
