@@ -124,9 +124,9 @@ namespace NotifyClient
                     if ('[' == line[0])
                         break;
 
-                    // A line with more than one '=' splits into more than two parts and is
-                    // skipped.
-                    String[] strs = Split(line, "=");
+                    // The key ends at the first '=', so a value may hold '=' too. A line with no
+                    // '=' is skipped.
+                    String[] strs = line.Split(new char[] { '=' }, 2);
                     if (null == strs || strs.Length != 2)
                         continue;
                     // Key names are compared case-sensitively, and the first match in the section

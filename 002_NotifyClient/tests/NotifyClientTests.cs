@@ -42,10 +42,13 @@ public class RwIniTests : IDisposable
     }
 
     [Fact]
-    public void ALineWithTwoEqualsSignsIsSkipped()
+    public void AValueThatHoldsEqualsSignsIsReadWholeAndReplacedInPlace()
     {
         File.WriteAllText(_path, "[S]\r\nkey=a=b\r\n");
-        Assert.Equal("fallback", RWINI.GetINI("S", "key", "fallback", _path));
+        Assert.Equal("a=b", RWINI.GetINI("S", "key", "fallback", _path));
+        RWINI.PutINI("S", "key", "http://h/?x=1&y=2", _path);
+        Assert.Equal("http://h/?x=1&y=2", RWINI.GetINI("S", "key", "fallback", _path));
+        Assert.Equal(new[] { "[S]", "key=http://h/?x=1&y=2" }, Lines());
     }
 }
 
