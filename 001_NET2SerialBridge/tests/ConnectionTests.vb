@@ -103,6 +103,50 @@ Public Class ConnectionTests
                  End Sub)
     End Sub
 
+    <Theory>
+    <InlineData("TCP服务器")>
+    <InlineData("Socket服务器")>
+    Public Sub TwoPeersThatSendTogetherEachShowWithTheirOwnText(ByVal mode As String)
+        WithForm(Sub(form)
+                     form.chk_netrx.Checked = True
+                     Dim port As Integer = NextPort()
+                     Start(form, mode, "127.0.0.1", port)
+                     Dim first As New TcpClient("127.0.0.1", port)
+                     Dim second As New TcpClient("127.0.0.1", port)
+                     WaitFor(Function() form.lst_clients.Items.Count = 3)
+                     ' The form shows neither before both have arrived.
+                     first.Client.Send(Encoding.Default.GetBytes("one"))
+                     Threading.Thread.Sleep(300)
+                     second.Client.Send(Encoding.Default.GetBytes("two"))
+                     Threading.Thread.Sleep(300)
+                     WaitFor(Function() form.txt_netrxCou.Text = "2")
+                     Assert.Contains("one [" & first.Client.LocalEndPoint.ToString() & "]", form.txt_netrx.Text)
+                     Assert.Contains("two [" & second.Client.LocalEndPoint.ToString() & "]", form.txt_netrx.Text)
+                     form.btn_run.PerformClick()
+                     GC.KeepAlive(first)
+                     GC.KeepAlive(second)
+                 End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("TCP服务器")>
+    <InlineData("Socket服务器")>
+    Public Sub APeerThatLeavesAtOnceLeavesTheServerTakingOthers(ByVal mode As String)
+        WithForm(Sub(form)
+                     Dim port As Integer = NextPort()
+                     Start(form, mode, "127.0.0.1", port)
+                     Dim quick As New TcpClient("127.0.0.1", port)
+                     quick.Close()
+                     ' The form is busy while the link is taken and dropped.
+                     Threading.Thread.Sleep(300)
+                     Pump(300)
+                     Dim other As New TcpClient("127.0.0.1", port)
+                     WaitFor(Function() form.lst_clients.Items.Contains(other.Client.LocalEndPoint.ToString()))
+                     form.btn_run.PerformClick()
+                     GC.KeepAlive(other)
+                 End Sub)
+    End Sub
+
     ''' <summary>
     ''' A socat pty pair stands in for the serial device; the test run preloads stubs/ptymodem.c.
     ''' 停止位 is left blank, the one text that matches a stop-bit entry while their names are hidden.
@@ -123,6 +167,9 @@ Public Class ConnectionTests
                                  form.seri_port.Text = folder & "/ttyA"
                                  form.seri_stopbits.Text = ""
                                  form.seri_ReadSleep.Text = "300"
+                                 ' The byte counters go on past Integer's range.
+                                 form.txt_comrxLen.Text = "2147483647"
+                                 form.txt_comtxLen.Text = "2147483647"
                                  Start(form, "UDP服务器", "127.0.0.2", port)
                                  ' The second half arrives within 延时, so the frame goes on whole.
                                  other.Write("po")
@@ -133,6 +180,16 @@ Public Class ConnectionTests
                                  SendToForm(peer, port, "ping")
                                  WaitFor(Function() other.BytesToRead = 4)
                                  Assert.Equal("ping", other.ReadExisting())
+                                 Assert.Equal("2147483651", form.txt_comrxLen.Text)
+                                 WaitFor(Function() form.txt_comtxLen.Text = "2147483651")
+                                 ' 发送区's send with its interval box empty sends once.
+                                 form.MI_o_s_serial.PerformClick()
+                                 form.Tab_sets.SelectedTab = form.Tab_Send
+                                 form.txt_comSendTime.Text = ""
+                                 form.txt_comsend.Text = "once"
+                                 form.btn_comSend.PerformClick()
+                                 WaitFor(Function() other.BytesToRead = 4)
+                                 Assert.Equal("once", other.ReadExisting())
                              End Using
                          End Sub)
             End Using

@@ -31,6 +31,23 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub AStartOnAPortInUseLeavesRunOpenToStop()
+        WithForm(Sub(form)
+                     Dim port As Integer = NextPort()
+                     Dim taken As New TcpListener(IPAddress.Loopback, port)
+                     taken.Start()
+                     Try
+                         Assert.ThrowsAny(Of Exception)(Sub() Start(form, "TCP服务器", "127.0.0.1", port))
+                         Assert.True(form.btn_run.Enabled)
+                         form.btn_run.PerformClick()
+                         Assert.Equal("运 行", form.btn_run.Text)
+                     Finally
+                         taken.Stop()
+                     End Try
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SendSendsToThePeerAndTimedSendRepeatsUntilUnchecked()
         WithForm(Sub(form)
                      Dim port As Integer = NextPort()
@@ -40,10 +57,13 @@ Public Class FormTests
                          form.MI_o_s_net.PerformClick()
                          form.Tab_sets.SelectedTab = form.Tab_Send
                          form.txt_netsend.Text = "ping"
+                         ' An empty interval box sends once; the byte counter goes on past Integer's range.
+                         form.txt_netSendTime.Text = ""
+                         form.txt_nettxLen.Text = "2147483647"
                          form.btn_netSend.PerformClick()
                          Assert.Equal("ping", Receive(peer))
                          WaitFor(Function() form.txt_nettxCou.Text = "1")
-                         Assert.Equal("4", form.txt_nettxLen.Text)
+                         Assert.Equal("2147483651", form.txt_nettxLen.Text)
                          form.txt_netSendTime.Text = "50"
                          form.chk_netSendTime.Checked = True
                          form.btn_netSend.PerformClick()
@@ -96,6 +116,11 @@ Public Class FormTests
                          SendToForm(peer, port, "de")
                          WaitFor(Function() form.txt_netrxCou.Text = "1")
                          Assert.Equal("2", form.txt_netrxLen.Text)
+                         ' The byte counter goes on past Integer's range.
+                         form.txt_netrxLen.Text = "2147483647"
+                         SendToForm(peer, port, "xyz")
+                         WaitFor(Function() form.txt_netrxCou.Text = "2")
+                         Assert.Equal("2147483650", form.txt_netrxLen.Text)
                      End Using
                  End Sub)
     End Sub

@@ -67,6 +67,8 @@ Public Module NativeMethods
             Dim mutexName As String = "89E473B2-4901-B4A5-95C5-08DC10147A17"
 
             Dim handle As IntPtr = CreateMutex(securityAttributes, initialOwner, mutexName)
+            ' True when another instance already holds the mutex.
+            result = handle <> IntPtr.Zero AndAlso Runtime.InteropServices.Marshal.GetLastWin32Error() = ErrorAlreadyExists
 
         Catch ex As Exception
             FeatureFlags.StartupModule._isInitialized = False

@@ -12,7 +12,8 @@ Public Module StartupModule
     Public _isInitialized As Boolean = True
 
     Public Sub Main()
-        AppHost.NativeMethods.CreateInstanceMutex()
+        ' A second instance ends here.
+        If AppHost.NativeMethods.CreateInstanceMutex() Then Exit Sub
         Application.Run(New NET2SerialBridge.Frm_COMMCenter())
     End Sub
 

@@ -30,24 +30,29 @@ Partial Public Class Frm_COMMCenter
 
     ''' <summary>
     ''' This runs on the background thread started in StartListening. The loop ends only when Accept
-    ''' or the handler setup throws, for example once the listener is closed. The client accepted
-    ''' last is then closed if it is still connected.
+    ''' throws, for example once the listener is closed. The client accepted last is then closed if
+    ''' it is still connected. A failure while taking one client, such as one that has already
+    ''' left, is logged and the loop goes on.
     ''' </summary>
     Private Sub AcceptClients() '异步等待新的TCP客户端接入
         Dim client As Net.Sockets.Socket = Nothing
         Try
             Do
                 client = SocListener.Accept()
-                Dim remotehnd As New commSocketServer(client, Me)
-                AddHandler remotehnd.dataReceived, AddressOf OnDataReceived
-                AddHandler remotehnd.dataSend, AddressOf OnDataSent
-                AddHandler remotehnd.removeClient, AddressOf SocServer_removeClient
+                Try
+                    Dim remotehnd As New commSocketServer(client, Me)
+                    AddHandler remotehnd.dataReceived, AddressOf OnDataReceived
+                    AddHandler remotehnd.dataSend, AddressOf OnDataSent
+                    AddHandler remotehnd.removeClient, AddressOf SocServer_removeClient
 
-                _socketServers.Add(remotehnd) '保存到管理列表
-                ' Invoke blocks this thread until the list is redrawn, so the new client is shown
-                ' before the next Accept.
-                Me.Invoke(New Action(Of String)(AddressOf RefreshClientList), "")
-                Me.BeginInvoke(New showDeledge(AddressOf AppendLog), "新的TCPIP客户端" + client.RemoteEndPoint.ToString() + "连接上来了")
+                    _socketServers.Add(remotehnd) '保存到管理列表
+                    ' Invoke blocks this thread until the list is redrawn, so the new client is shown
+                    ' before the next Accept.
+                    Me.Invoke(New Action(Of String)(AddressOf RefreshClientList), "")
+                    Me.BeginInvoke(New showDeledge(AddressOf AppendLog), "新的TCPIP客户端" + client.RemoteEndPoint.ToString() + "连接上来了")
+                Catch exp As Exception
+                    AppHost.NativeMethods.AppendLog(exp.Message)
+                End Try
             Loop
         Catch exp As Exception
             If client IsNot Nothing AndAlso client.Connected Then
@@ -103,11 +108,9 @@ Partial Public Class Frm_COMMCenter
     ''' <remarks></remarks>
     Private Sub OnDataReceived(ByVal remoteEndPoint As String, ByVal receiveData As String)
         '异步的调用界面显示
-        _callbackArgs(0) = remoteEndPoint
-        _callbackArgs(1) = receiveData
-        ' The array is spread into AppendNetReceived's parameters by position, so element 0 must
-        ' be the endpoint and element 1 the data.
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), _callbackArgs)
+        ' Each call passes its own arguments, which are spread into AppendNetReceived's parameters
+        ' by position: the endpoint first, then the data.
+        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), remoteEndPoint, receiveData)
         '转发数据到串口里面去
         If _isConnected Then
             SendToSerial(receiveData)
@@ -117,11 +120,9 @@ Partial Public Class Frm_COMMCenter
     End Sub
 
     Private Sub OnDataSent(ByVal remoteEndPoint As String, ByVal sendData As String)
-        _callbackArgs(0) = remoteEndPoint
-        _callbackArgs(1) = sendData
         ' Invoke makes the sending thread wait for the display update, unlike the client-side
         ' BeginInvoke.
-        Me.Invoke(New TCPServerReceivedDeledge(AddressOf Me.AppendNetSent), _callbackArgs)
+        Me.Invoke(New TCPServerReceivedDeledge(AddressOf Me.AppendNetSent), remoteEndPoint, sendData)
     End Sub
 
     Private Sub OnClientError(ByVal msg As String)
@@ -182,9 +183,7 @@ Partial Public Class Frm_COMMCenter
 
     Private Sub OnClientDataReceived(ByVal remoteEndPoint As String, ByVal receiveData As String)
         '异步的调用界面显示
-        _callbackArgs(0) = remoteEndPoint
-        _callbackArgs(1) = receiveData
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), _callbackArgs)
+        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), remoteEndPoint, receiveData)
         '转发数据到串口里面去
         If _isConnected Then
             SendToSerial(receiveData)
@@ -194,9 +193,7 @@ Partial Public Class Frm_COMMCenter
     End Sub
 
     Private Sub OnClientDataSent(ByVal remoteEndPoint As String, ByVal isSuccessed As Boolean, ByVal sendData As String)
-        _callbackArgs(0) = remoteEndPoint
-        _callbackArgs(1) = sendData
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf Me.AppendNetSent), _callbackArgs)
+        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf Me.AppendNetSent), remoteEndPoint, sendData)
     End Sub
 
 #End Region
@@ -243,21 +240,19 @@ Partial Public Class Frm_COMMCenter
 
     Private Sub AppendNetReceived(ByVal remoteEndPoint As String, ByVal receiveData As String)
         If txt_netrx.InvokeRequired() Then
-            _callbackArgs(0) = remoteEndPoint
-            _callbackArgs(1) = receiveData
-            Me.Invoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), _callbackArgs)
+            Me.Invoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), remoteEndPoint, receiveData)
         Else
             Try
                 If Integer.Parse("0" + txt_netrxCou.Text) > 100000000 Then
                     txt_netrxCou.Text = ""
                 End If
-                If Integer.Parse("0" + txt_netrxLen.Text) > 10000000000 Then
+                If Long.Parse("0" + txt_netrxLen.Text) > 10000000000 Then
                     txt_netrxLen.Text = ""
                 End If
                 txt_netrxCou.Text = Integer.Parse("0" + txt_netrxCou.Text) + 1
                 ' The length counter adds encoded bytes, not characters, so a character outside
                 ' the single-byte range adds more than 1.
-                txt_netrxLen.Text = Integer.Parse("0" + txt_netrxLen.Text) + System.Text.Encoding.Default.GetBytes(receiveData).Length
+                txt_netrxLen.Text = Long.Parse("0" + txt_netrxLen.Text) + System.Text.Encoding.Default.GetBytes(receiveData).Length
                 If chk_netrx.Checked = True Then
                     If txt_netrx.TextLength > 15000 Then '超过大小清空textbox里面的所有数据
                         txt_netrx.Text = ""
@@ -273,16 +268,14 @@ Partial Public Class Frm_COMMCenter
 
     Private Sub AppendNetSent(ByVal remoteEndPoint As String, ByVal receiveData As String)
         If txt_nettx.InvokeRequired() Then
-            _callbackArgs(0) = remoteEndPoint
-            _callbackArgs(1) = receiveData
-            Me.Invoke(New TCPServerReceivedDeledge(AddressOf AppendNetSent), _callbackArgs)
+            Me.Invoke(New TCPServerReceivedDeledge(AddressOf AppendNetSent), remoteEndPoint, receiveData)
         Else
             Dim isSuccess As Boolean = False
             Try
                 If Integer.Parse("0" + txt_nettxCou.Text) > 100000000 Then
                     txt_nettxCou.Text = ""
                 End If
-                If Integer.Parse("0" + txt_nettxLen.Text) > 10000000000 Then
+                If Long.Parse("0" + txt_nettxLen.Text) > 10000000000 Then
                     txt_nettxLen.Text = ""
                 End If
                 '发送通过判断
@@ -294,7 +287,7 @@ Partial Public Class Frm_COMMCenter
 
                 If isSuccess Then
                     txt_nettxCou.Text = Integer.Parse("0" + txt_nettxCou.Text) + 1
-                    txt_nettxLen.Text = Integer.Parse("0" + txt_nettxLen.Text) + System.Text.Encoding.Default.GetBytes(receiveData).Length
+                    txt_nettxLen.Text = Long.Parse("0" + txt_nettxLen.Text) + System.Text.Encoding.Default.GetBytes(receiveData).Length
                 End If
                 If chk_nettx.Checked = True Then
                     If txt_nettx.TextLength > 15000 Then
@@ -320,12 +313,12 @@ Partial Public Class Frm_COMMCenter
             If Integer.Parse("0" + txt_comrxCou.Text) > 100000000 Then
                 txt_comrxCou.Text = ""
             End If
-            If Integer.Parse("0" + txt_comrxLen.Text) > 10000000000 Then
+            If Long.Parse("0" + txt_comrxLen.Text) > 10000000000 Then
                 txt_comrxLen.Text = ""
             End If
 
             txt_comrxCou.Text = Integer.Parse("0" + txt_comrxCou.Text) + 1
-            txt_comrxLen.Text = Integer.Parse("0" + txt_comrxLen.Text) + System.Text.Encoding.Default.GetBytes(msg).Length
+            txt_comrxLen.Text = Long.Parse("0" + txt_comrxLen.Text) + System.Text.Encoding.Default.GetBytes(msg).Length
             If chk_comrx.Checked = True Then
                 If txt_comrx.TextLength > 15000 Then
                     txt_comrx.Text = ""

@@ -29,13 +29,13 @@ Partial Public Class Frm_COMMCenter
             If Integer.Parse(StringTable.GetString(1368) & txt_comtxCou.Text) > 100000000 Then
                 txt_comtxCou.Text = StringTable.GetString(1372)
             End If
-            If Integer.Parse(StringTable.GetString(1376) & txt_comtxLen.Text) > 10000000000 Then
+            If Long.Parse(StringTable.GetString(1376) & txt_comtxLen.Text) > 10000000000 Then
                 txt_comtxLen.Text = StringTable.GetString(1380)
             End If
             txt_comtxCou.Text = (Integer.Parse(StringTable.GetString(1384) & txt_comtxCou.Text) + 1)
             ' The length counter adds bytes under Encoding.Default, the system ANSI code page, not
             ' characters. For example, "AB" adds 2 under a single-byte code page.
-            txt_comtxLen.Text = (Integer.Parse(StringTable.GetString(1388) & txt_comtxLen.Text) + Encoding.Default.GetBytes([as]).Length)
+            txt_comtxLen.Text = (Long.Parse(StringTable.GetString(1388) & txt_comtxLen.Text) + Encoding.Default.GetBytes([as]).Length)
 
             If chk_comtx.Checked = True Then
                 ' The box is cleared before it grows past 15000 characters. Entries are prepended,
@@ -80,26 +80,31 @@ Partial Public Class Frm_COMMCenter
     End Sub
     ''' <summary>
     ''' Blocks on AcceptTcpClient in a loop. When the listener is stopped, the call throws, and the
-    ''' empty catch ends the loop and the thread.
+    ''' empty catch ends the loop and the thread. A failure while taking one client, such as one
+    ''' that has already left, is logged and the loop goes on.
     ''' </summary>
     Private Sub AcceptTcpClients()
         If StringTable.GetFlag(96) Then
             Try
                 Do
                     Dim tc As Net.Sockets.TcpClient = Listener.AcceptTcpClient()
-                    Dim SerCli As New commTCPServer(tc, Me)
+                    Try
+                        Dim SerCli As New commTCPServer(tc, Me)
 
-                    AddHandler SerCli.dataReceived, AddressOf OnTcpServerDataReceived
-                    AddHandler SerCli.dataSend, AddressOf OnTcpServerDataSent
+                        AddHandler SerCli.dataReceived, AddressOf OnTcpServerDataReceived
+                        AddHandler SerCli.dataSend, AddressOf OnTcpServerDataSent
 
-                    AddHandler SerCli.removeClient, AddressOf TCPServer_removeClient
-                    _tcpServers.Add(SerCli)
+                        AddHandler SerCli.removeClient, AddressOf TCPServer_removeClient
+                        _tcpServers.Add(SerCli)
 
-                    ' Invoke is synchronous, so the list is refreshed on the UI thread before the
-                    ' next client is accepted.
-                    Invoke(New Action(Of String)(AddressOf RefreshClientList2), New Object() {""})
+                        ' Invoke is synchronous, so the list is refreshed on the UI thread before the
+                        ' next client is accepted.
+                        Invoke(New Action(Of String)(AddressOf RefreshClientList2), New Object() {""})
 
-                    BeginInvoke(New showDeledge(AddressOf AppendLog), StringTable.GetString(1416) & tc.Client.RemoteEndPoint.ToString & StringTable.GetString(1420))
+                        BeginInvoke(New showDeledge(AddressOf AppendLog), StringTable.GetString(1416) & tc.Client.RemoteEndPoint.ToString & StringTable.GetString(1420))
+                    Catch ex As Exception
+                        NativeMethods.AppendLog(ex.Message)
+                    End Try
                 Loop
             Catch e As Exception
             End Try
@@ -148,9 +153,7 @@ Partial Public Class Frm_COMMCenter
     End Sub
 
     Private Sub OnTcpServerDataReceived(ByVal client As String, ByVal param As String)
-        _callbackArgs(0) = client
-        _callbackArgs(1) = param
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), _callbackArgs)
+        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), client, param)
 
         ' The serial link takes precedence. Data goes back out to the network only when the serial
         ' side is not connected.
@@ -162,9 +165,7 @@ Partial Public Class Frm_COMMCenter
     End Sub
 
     Private Sub OnTcpServerDataSent(ByVal client As String, ByVal param As String)
-        _callbackArgs(0) = client
-        _callbackArgs(1) = param
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetSent), _callbackArgs)
+        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetSent), client, param)
     End Sub
 
 
@@ -243,9 +244,7 @@ Partial Public Class Frm_COMMCenter
     End Sub
 
     Private Sub OnTcpClientDataReceived(ByVal client As String, ByVal param As String)
-        _callbackArgs(0) = client
-        _callbackArgs(1) = param
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), _callbackArgs)
+        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), client, param)
 
         If _isConnected Then '串口转网络
             SendToSerial(param)
@@ -255,9 +254,7 @@ Partial Public Class Frm_COMMCenter
     End Sub
 
     Private Sub OnTcpClientDataSent(ByVal client As String, ByVal success As Boolean, ByVal param As String)
-        _callbackArgs(0) = client
-        _callbackArgs(1) = param
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetSent), _callbackArgs)
+        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetSent), client, param)
     End Sub
 
     Private Sub StartUdp()
@@ -289,18 +286,18 @@ Partial Public Class Frm_COMMCenter
 
             BeginInvoke(New showDeledge(AddressOf AppendLog), ex.Message)
 
-            ' The UDP session is torn down and restarted immediately, with no delay, while the run
-            ' button still shows the running label.
+            ' The UDP session is torn down and, while the run button still shows the running label,
+            ' restarted through the message queue after 2 seconds, as the other links retry.
             StopClientSession()
             If btn_run.Text = StringTable.GetString(1488) Then
-                StartUdp()
+                System.Windows.Forms.Application.DoEvents()
+                System.Threading.Thread.Sleep(2000)
+                If btn_run.Text = StringTable.GetString(1488) Then BeginInvoke(New MethodInvoker(AddressOf StartUdp))
             End If
         End Try
     End Sub
     Private Sub OnUdpDataReceived(ByVal client As String, ByVal param As String)
-        _callbackArgs(0) = client
-        _callbackArgs(1) = param
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), _callbackArgs)
+        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), client, param)
 
         If _isConnected Then '串口转网络
             SendToSerial(param)
@@ -310,9 +307,7 @@ Partial Public Class Frm_COMMCenter
     End Sub
 
     Private Sub OnUdpDataSent(ByVal client As String, ByVal success As Boolean, ByVal param As String)
-        _callbackArgs(0) = client
-        _callbackArgs(1) = param
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetSent), _callbackArgs)
+        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetSent), client, param)
     End Sub
 
     Private Sub OpenSerialPort(ByVal param As String) '连接串口

@@ -247,8 +247,8 @@ Partial Public Class Frm_COMMCenter
         ' Every start or stop re-checks registration, so a mismatch re-arms the exit countdown.
         Me.TimerNoReg.Enabled = Me._receiveBuffer <> AppHost.NativeMethods.GetMachineIdText()
 
-        ' Both controls stay disabled until ToggleRun returns. If ToggleRun throws, they are never
-        ' re-enabled.
+        ' Both controls stay disabled until ToggleRun returns, or throws because a start failed;
+        ' then 停 止 stops what did start.
         Me.btn_run.Enabled = False
         Me.MI_o_start.Enabled = False
         ' The button text is the run state. Matching btnrun_text means stopped, so this branch
@@ -270,9 +270,12 @@ Partial Public Class Frm_COMMCenter
         End If
         ' The tray menu item mirrors the button text so both show the same next action.
         Me.MI_o_start.Text = Me.btn_run.Text
-        ToggleRun()
-        Me.btn_run.Enabled = True
-        Me.MI_o_start.Enabled = True
+        Try
+            ToggleRun()
+        Finally
+            Me.btn_run.Enabled = True
+            Me.MI_o_start.Enabled = True
+        End Try
     End Sub
 
     Private Sub ShowAdminDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_f_Admin.Click
@@ -390,8 +393,8 @@ Partial Public Class Frm_COMMCenter
         Me.TimerCom.Enabled = False
         ' Prefixing "0" makes empty text read as 0, and "250" still reads as 250. Val stops at the
         ' first non-numeric character, so "100ms" gives 100. Timer.Interval accepts only values of
-        ' 1 or more, so the text must hold a positive number of milliseconds.
-        Me.TimerCom.Interval = CInt(Val("0" & Me.txt_comSendTime.Text))
+        ' 1 or more, so text that reads as 0 keeps the interval it had.
+        If Val("0" & Me.txt_comSendTime.Text) >= 1 Then Me.TimerCom.Interval = CInt(Val("0" & Me.txt_comSendTime.Text))
         SendToSerial(txt_comsend.Text)
         Me.TimerCom.Enabled = Me.chk_comSendTime.Checked
 
@@ -400,8 +403,8 @@ Partial Public Class Frm_COMMCenter
     Private Sub ConfigureNetSendTimer(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerNET.Tick
         Me.TimerNET.Enabled = False
         ' This parses the text the same way as the serial timer: empty gives 0, "0250" gives 250,
-        ' and the interval must be 1 or more.
-        Me.TimerNET.Interval = CInt(Val("0" & Me.txt_netSendTime.Text))
+        ' and the interval must be 1 or more, else it stays as it was.
+        If Val("0" & Me.txt_netSendTime.Text) >= 1 Then Me.TimerNET.Interval = CInt(Val("0" & Me.txt_netSendTime.Text))
         SendToNetwork(txt_netsend.Text)
         Me.TimerNET.Enabled = Me.chk_netSendTime.Checked
     End Sub

@@ -73,10 +73,6 @@ Partial Public Class Frm_COMMCenter
 
     '--通知栏
     Private _trayIcon As NotifyClient.NotifyIcon                    '--通知栏图标
-    ''' <summary>
-    ''' The 1 is the upper bound, not the length, so this array holds two slots, indices 0 and 1.
-    ''' </summary>
-    Private _callbackArgs(1) As Object                              '--向第二个线程中传递两个参数
     Private _remainingCheckCount As Integer = 1800
     ''' <summary>
     ''' This starts empty rather than Nothing, so Length and string methods work before any data has
