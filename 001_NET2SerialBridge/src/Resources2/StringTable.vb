@@ -1,6 +1,6 @@
 ' Stand-in for the form's hidden string table, by the owner's rule: the texts that
-' Frm_COMMCenter.3.vb reads through GetString stay hidden, so GetString decodes nothing and
-' returns an empty string. GetFlag holds the form's switches, as its callers use them.
+' Frm_COMMCenter.TcpUdpSerial.vb reads through GetString stay hidden, so GetString decodes
+' nothing and returns an empty string. GetFlag holds the form's switches, as its callers use them.
 Namespace Resources2
 
 Public Module StringTable
