@@ -481,10 +481,10 @@ Partial Public Class Frm_COMMCenter
         End If
     End Sub
 
-    Public Delegate Sub SocServerDeledge(ByVal sender As communication.commSocketServer, ByVal msg As String)
-    Public Delegate Sub TCPServerDeledge(ByVal sender As communication.commTCPServer, ByVal msg As String)
-    Public Delegate Sub TCPServerReceivedDeledge(ByVal remote As String, ByVal msg As String)
-    Public Delegate Sub showDeledge(ByVal msg As String)
+    Public Delegate Sub SocServerDelegate(ByVal sender As communication.commSocketServer, ByVal msg As String)
+    Public Delegate Sub TCPServerDelegate(ByVal sender As communication.commTCPServer, ByVal msg As String)
+    Public Delegate Sub TCPServerReceivedDelegate(ByVal remote As String, ByVal msg As String)
+    Public Delegate Sub showDelegate(ByVal msg As String)
 
 End Class
 End Namespace

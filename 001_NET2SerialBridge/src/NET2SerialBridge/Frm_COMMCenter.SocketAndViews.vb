@@ -14,7 +14,7 @@ Partial Public Class Frm_COMMCenter
         Try
             ' Up to 10 pending connections can queue before Accept takes them.
             SocListener.Listen(10)
-            Me.BeginInvoke(New showDeledge(AddressOf AppendLog), "本地TCPIP服务器已开启,等待其他客户端连接 ," + SocListener.LocalEndPoint.ToString())
+            Me.BeginInvoke(New showDelegate(AddressOf AppendLog), "本地TCPIP服务器已开启,等待其他客户端连接 ," + SocListener.LocalEndPoint.ToString())
 
             _socketListenThread = New Threading.Thread(AddressOf AcceptClients)
             ' A background thread does not keep the process alive after the form closes.
@@ -22,7 +22,7 @@ Partial Public Class Frm_COMMCenter
             _socketListenThread.Start()
         Catch exp As Exception
             AppHost.NativeMethods.AppendLog("服务器开启失败" + exp.Message)
-            Me.BeginInvoke(New showDeledge(AddressOf AppendLog), exp.Message + ",绑定端口失败，端口已被占用")
+            Me.BeginInvoke(New showDelegate(AddressOf AppendLog), exp.Message + ",绑定端口失败，端口已被占用")
             ' The exception is rethrown so the caller knows the server did not start.
             Throw exp
         End Try
@@ -49,7 +49,7 @@ Partial Public Class Frm_COMMCenter
                     ' Invoke blocks this thread until the list is redrawn, so the new client is shown
                     ' before the next Accept.
                     Me.Invoke(New Action(Of String)(AddressOf RefreshClientList), "")
-                    Me.BeginInvoke(New showDeledge(AddressOf AppendLog), "新的TCPIP客户端" + client.RemoteEndPoint.ToString() + "连接上来了")
+                    Me.BeginInvoke(New showDelegate(AddressOf AppendLog), "新的TCPIP客户端" + client.RemoteEndPoint.ToString() + "连接上来了")
                 Catch exp As Exception
                     AppHost.NativeMethods.AppendLog(exp.Message)
                 End Try
@@ -64,7 +64,7 @@ Partial Public Class Frm_COMMCenter
     '更新客户端列表
     Private Sub RefreshClientList(ByVal msg As String)
         If lst_clients.InvokeRequired Then
-            Me.Invoke(New showDeledge(AddressOf RefreshClientList), msg)
+            Me.Invoke(New showDelegate(AddressOf RefreshClientList), msg)
         Else
             lst_clients.Items.Clear()
             ' The rows are rebuilt, so any stored selection index no longer points at the same
@@ -110,7 +110,7 @@ Partial Public Class Frm_COMMCenter
         '异步的调用界面显示
         ' Each call passes its own arguments, which are spread into AppendNetReceived's parameters
         ' by position: the endpoint first, then the data.
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), remoteEndPoint, receiveData)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetReceived), remoteEndPoint, receiveData)
         '转发数据到串口里面去
         If _isConnected Then
             SendToSerial(receiveData)
@@ -122,7 +122,7 @@ Partial Public Class Frm_COMMCenter
     Private Sub OnDataSent(ByVal remoteEndPoint As String, ByVal sendData As String)
         ' Invoke makes the sending thread wait for the display update, unlike the client-side
         ' BeginInvoke.
-        Me.Invoke(New TCPServerReceivedDeledge(AddressOf Me.AppendNetSent), remoteEndPoint, sendData)
+        Me.Invoke(New TCPServerReceivedDelegate(AddressOf Me.AppendNetSent), remoteEndPoint, sendData)
     End Sub
 
     Private Sub OnClientError(ByVal msg As String)
@@ -130,10 +130,10 @@ Partial Public Class Frm_COMMCenter
             If btn_run.InvokeRequired Then
                 ' This re-enters on the UI thread. Everything below runs there, including the 2
                 ' second sleep, which freezes the form for that time.
-                Me.Invoke(New showDeledge(AddressOf OnClientError), msg)
+                Me.Invoke(New showDelegate(AddressOf OnClientError), msg)
                 Exit Sub
             End If
-            Me.BeginInvoke(New showDeledge(AddressOf AppendLog), msg)
+            Me.BeginInvoke(New showDelegate(AddressOf AppendLog), msg)
             StopSocketStream()
             ' Pending messages are processed before the sleep so that the stop shows on screen.
             System.Windows.Forms.Application.DoEvents()
@@ -145,8 +145,8 @@ Partial Public Class Frm_COMMCenter
             End If
         Catch exp As Exception
             AppHost.NativeMethods.AppendLog("" + exp.Message)
-            Me.BeginInvoke(New showDeledge(AddressOf AppendLog), exp.Message)
-            Me.BeginInvoke(New showDeledge(AddressOf OnClientError), exp.Message)
+            Me.BeginInvoke(New showDelegate(AddressOf AppendLog), exp.Message)
+            Me.BeginInvoke(New showDelegate(AddressOf OnClientError), exp.Message)
         End Try
     End Sub
 
@@ -168,22 +168,22 @@ Partial Public Class Frm_COMMCenter
                 AddHandler _socketClientHandler.dataReceived, AddressOf OnClientDataReceived
                 AddHandler _socketClientHandler.dataSend, AddressOf OnClientDataSent
                 AddHandler _socketClientHandler.ErrorPro, AddressOf OnClientError
-                Me.BeginInvoke(New showDeledge(AddressOf AppendLog), "tcpip客户连接成功：远端：" + _socketClient.RemoteEndPoint.ToString() + ";本地：" + _socketClient.LocalEndPoint.ToString())
+                Me.BeginInvoke(New showDelegate(AddressOf AppendLog), "tcpip客户连接成功：远端：" + _socketClient.RemoteEndPoint.ToString() + ";本地：" + _socketClient.LocalEndPoint.ToString())
                 '更新列表
                 lst_clients.Items.Clear()
                 lst_clients.Items.Add(_socketClient.LocalEndPoint.ToString())
             End If
         Catch exp As Exception
             AppHost.NativeMethods.AppendLog("客户端绑定失败" + exp.Message)
-            Me.BeginInvoke(New showDeledge(AddressOf AppendLog), exp.Message)
-            Me.BeginInvoke(New showDeledge(AddressOf OnClientError), exp.Message)
+            Me.BeginInvoke(New showDelegate(AddressOf AppendLog), exp.Message)
+            Me.BeginInvoke(New showDelegate(AddressOf OnClientError), exp.Message)
 
         End Try
     End Sub
 
     Private Sub OnClientDataReceived(ByVal remoteEndPoint As String, ByVal receiveData As String)
         '异步的调用界面显示
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), remoteEndPoint, receiveData)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetReceived), remoteEndPoint, receiveData)
         '转发数据到串口里面去
         If _isConnected Then
             SendToSerial(receiveData)
@@ -193,7 +193,7 @@ Partial Public Class Frm_COMMCenter
     End Sub
 
     Private Sub OnClientDataSent(ByVal remoteEndPoint As String, ByVal isSuccessed As Boolean, ByVal sendData As String)
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf Me.AppendNetSent), remoteEndPoint, sendData)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf Me.AppendNetSent), remoteEndPoint, sendData)
     End Sub
 
 #End Region
@@ -201,7 +201,7 @@ Partial Public Class Frm_COMMCenter
 #Region "业务函数"
     Private Sub AppendLog(ByVal msg As String)
         If txt_log.InvokeRequired() Then
-            Me.Invoke(New showDeledge(AddressOf AppendLog), msg)
+            Me.Invoke(New showDelegate(AddressOf AppendLog), msg)
         Else
             '如果log窗口字符超过15000个，就清除buf
             If chk_log.Checked = True Then
@@ -240,7 +240,7 @@ Partial Public Class Frm_COMMCenter
 
     Private Sub AppendNetReceived(ByVal remoteEndPoint As String, ByVal receiveData As String)
         If txt_netrx.InvokeRequired() Then
-            Me.Invoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), remoteEndPoint, receiveData)
+            Me.Invoke(New TCPServerReceivedDelegate(AddressOf AppendNetReceived), remoteEndPoint, receiveData)
         Else
             Try
                 If Integer.Parse("0" + txt_netrxCou.Text) > 100000000 Then
@@ -261,14 +261,14 @@ Partial Public Class Frm_COMMCenter
                 End If
             Catch exp As Exception
                 AppHost.NativeMethods.AppendLog("显示窗口更新问题: " + exp.Message)
-                Me.BeginInvoke(New showDeledge(AddressOf AppendLog), exp.Message + "数据量过大，内存泄漏")
+                Me.BeginInvoke(New showDelegate(AddressOf AppendLog), exp.Message + "数据量过大，内存泄漏")
             End Try
         End If
     End Sub
 
     Private Sub AppendNetSent(ByVal remoteEndPoint As String, ByVal receiveData As String)
         If txt_nettx.InvokeRequired() Then
-            Me.Invoke(New TCPServerReceivedDeledge(AddressOf AppendNetSent), remoteEndPoint, receiveData)
+            Me.Invoke(New TCPServerReceivedDelegate(AddressOf AppendNetSent), remoteEndPoint, receiveData)
         Else
             Dim isSuccess As Boolean = False
             Try
@@ -297,7 +297,7 @@ Partial Public Class Frm_COMMCenter
                 End If
             Catch exp As Exception
                 AppHost.NativeMethods.AppendLog("显示窗口更新问题: " + exp.Message)
-                Me.BeginInvoke(New showDeledge(AddressOf AppendLog), exp.Message + "数据量过大，内存泄漏")
+                Me.BeginInvoke(New showDelegate(AddressOf AppendLog), exp.Message + "数据量过大，内存泄漏")
             End Try
         End If
     End Sub
@@ -308,7 +308,7 @@ Partial Public Class Frm_COMMCenter
 
     Private Sub AppendComReceived(ByVal msg As String)
         If txt_comrx.InvokeRequired Then
-            Me.Invoke(New showDeledge(AddressOf AppendComReceived), msg)
+            Me.Invoke(New showDelegate(AddressOf AppendComReceived), msg)
         Else
             If Integer.Parse("0" + txt_comrxCou.Text) > 100000000 Then
                 txt_comrxCou.Text = ""

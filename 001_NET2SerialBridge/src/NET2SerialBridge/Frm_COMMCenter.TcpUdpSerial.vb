@@ -21,7 +21,7 @@ Partial Public Class Frm_COMMCenter
         End If
 
         If txt_comtx.InvokeRequired Then
-            Dim d As New showDeledge(AddressOf AppendSerialText)
+            Dim d As New showDelegate(AddressOf AppendSerialText)
             Me.Invoke(d, New Object() {[as]})
         Else
             ' The counters are reset once they pass their limits, so the displayed totals wrap
@@ -64,7 +64,7 @@ Partial Public Class Frm_COMMCenter
         Try '创建一个新的Tcplistener对象并启动监听
             Listener.Start()
             '显示  
-            BeginInvoke(New showDeledge(AddressOf AppendLog), StringTable.GetString(1400) & Listener.Server.LocalEndPoint.ToString & StringTable.GetString(1404))
+            BeginInvoke(New showDelegate(AddressOf AppendLog), StringTable.GetString(1400) & Listener.Server.LocalEndPoint.ToString & StringTable.GetString(1404))
 
             _listenerThread = New Thread(AddressOf AcceptTcpClients)
             ' The thread is marked as background so a pending AcceptTcpClient does not keep the
@@ -74,7 +74,7 @@ Partial Public Class Frm_COMMCenter
 
         Catch ex As Exception
             NativeMethods.AppendLog(StringTable.GetString(1408) & ex.Message)
-            BeginInvoke(New showDeledge(AddressOf AppendLog), ex.Message & StringTable.GetString(1412))
+            BeginInvoke(New showDelegate(AddressOf AppendLog), ex.Message & StringTable.GetString(1412))
             Throw ex
         End Try
     End Sub
@@ -101,7 +101,7 @@ Partial Public Class Frm_COMMCenter
                         ' next client is accepted.
                         Invoke(New Action(Of String)(AddressOf RefreshClientList2), New Object() {""})
 
-                        BeginInvoke(New showDeledge(AddressOf AppendLog), StringTable.GetString(1416) & tc.Client.RemoteEndPoint.ToString & StringTable.GetString(1420))
+                        BeginInvoke(New showDelegate(AddressOf AppendLog), StringTable.GetString(1416) & tc.Client.RemoteEndPoint.ToString & StringTable.GetString(1420))
                     Catch ex As Exception
                         NativeMethods.AppendLog(ex.Message)
                     End Try
@@ -117,7 +117,7 @@ Partial Public Class Frm_COMMCenter
     Private Sub RefreshClientList2(ByVal msg As String)
         If StringTable.GetFlag(100) Then
             If lst_clients.InvokeRequired Then
-                Dim d As New showDeledge(AddressOf RefreshClientList2)
+                Dim d As New showDelegate(AddressOf RefreshClientList2)
                 Me.Invoke(d, New Object() {msg})
             Else
                 lst_clients.Items.Clear()
@@ -153,7 +153,7 @@ Partial Public Class Frm_COMMCenter
     End Sub
 
     Private Sub OnTcpServerDataReceived(ByVal client As String, ByVal param As String)
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), client, param)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetReceived), client, param)
 
         ' The serial link takes precedence. Data goes back out to the network only when the serial
         ' side is not connected.
@@ -165,7 +165,7 @@ Partial Public Class Frm_COMMCenter
     End Sub
 
     Private Sub OnTcpServerDataSent(ByVal client As String, ByVal param As String)
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetSent), client, param)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetSent), client, param)
     End Sub
 
 
@@ -183,10 +183,10 @@ Partial Public Class Frm_COMMCenter
 
         Try
             If btn_run.InvokeRequired Then
-                Dim d As New showDeledge(AddressOf OnTcpClientError)
+                Dim d As New showDelegate(AddressOf OnTcpClientError)
                 Me.Invoke(d, New Object() {[as]})
             Else
-                BeginInvoke(New showDeledge(AddressOf AppendLog), [as])
+                BeginInvoke(New showDelegate(AddressOf AppendLog), [as])
                 StopPeerSession()
                 System.Windows.Forms.Application.DoEvents()
                 ' This sleep blocks the UI thread for 2 seconds. DoEvents runs first so pending UI
@@ -198,11 +198,11 @@ Partial Public Class Frm_COMMCenter
             End If
         Catch ex As Exception
             NativeMethods.AppendLog(StringTable.GetString(1440) & ex.Message)
-            BeginInvoke(New showDeledge(AddressOf AppendLog), ex.Message)
+            BeginInvoke(New showDelegate(AddressOf AppendLog), ex.Message)
 
             ' A failure during recovery posts this handler again. Failures therefore keep
             ' retrying, with a 2-second pause in each pass, until the run button label changes.
-            BeginInvoke(New showDeledge(AddressOf OnTcpClientError), ex.Message)
+            BeginInvoke(New showDelegate(AddressOf OnTcpClientError), ex.Message)
         End Try
     End Sub
 
@@ -226,7 +226,7 @@ Partial Public Class Frm_COMMCenter
                     AddHandler _tcpClientHandler.dataSend, AddressOf OnTcpClientDataSent
                     AddHandler _tcpClientHandler.ErrorPro, AddressOf OnTcpClientError
 
-                    BeginInvoke(New showDeledge(AddressOf AppendLog), StringTable.GetString(1448) & _tcpClientSocket.Client.RemoteEndPoint.ToString & StringTable.GetString(1452) & _tcpClientSocket.Client.LocalEndPoint.ToString & StringTable.GetString(1456))
+                    BeginInvoke(New showDelegate(AddressOf AppendLog), StringTable.GetString(1448) & _tcpClientSocket.Client.RemoteEndPoint.ToString & StringTable.GetString(1452) & _tcpClientSocket.Client.LocalEndPoint.ToString & StringTable.GetString(1456))
 
                     lst_clients.Items.Clear()
                     lst_clients.Items.Add(_tcpClientSocket.Client.LocalEndPoint.ToString)
@@ -235,16 +235,16 @@ Partial Public Class Frm_COMMCenter
             Catch ex As Exception
                 NativeMethods.AppendLog(StringTable.GetString(1460) & ex.Message)
 
-                BeginInvoke(New showDeledge(AddressOf AppendLog), ex.Message)
+                BeginInvoke(New showDelegate(AddressOf AppendLog), ex.Message)
 
                 ' A failed connect goes through the same error handler, which drives the retry.
-                BeginInvoke(New showDeledge(AddressOf OnTcpClientError), ex.Message)
+                BeginInvoke(New showDelegate(AddressOf OnTcpClientError), ex.Message)
             End Try
         End If
     End Sub
 
     Private Sub OnTcpClientDataReceived(ByVal client As String, ByVal param As String)
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), client, param)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetReceived), client, param)
 
         If _isConnected Then '串口转网络
             SendToSerial(param)
@@ -254,7 +254,7 @@ Partial Public Class Frm_COMMCenter
     End Sub
 
     Private Sub OnTcpClientDataSent(ByVal client As String, ByVal success As Boolean, ByVal param As String)
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetSent), client, param)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetSent), client, param)
     End Sub
 
     Private Sub StartUdp()
@@ -277,14 +277,14 @@ Partial Public Class Frm_COMMCenter
             AddHandler _udpHandler.dataSend, AddressOf OnUdpDataSent
             AddHandler _udpHandler.ErrorPro, AddressOf AppendLog
 
-            BeginInvoke(New showDeledge(AddressOf AppendLog), StringTable.GetString(1472) & BRO_REMOTEEP.ToString & StringTable.GetString(1476) & BRO_SENDEP.ToString & StringTable.GetString(1480) & net_type.Text)
+            BeginInvoke(New showDelegate(AddressOf AppendLog), StringTable.GetString(1472) & BRO_REMOTEEP.ToString & StringTable.GetString(1476) & BRO_SENDEP.ToString & StringTable.GetString(1480) & net_type.Text)
 
             lst_clients.Items.Clear()
             lst_clients.Items.Add(BRO_SENDEP.ToString)
         Catch ex As Exception
             NativeMethods.AppendLog(StringTable.GetString(1484) & ex.Message)
 
-            BeginInvoke(New showDeledge(AddressOf AppendLog), ex.Message)
+            BeginInvoke(New showDelegate(AddressOf AppendLog), ex.Message)
 
             ' The UDP session is torn down and, while the run button still shows the running label,
             ' restarted through the message queue after 2 seconds, as the other links retry.
@@ -297,7 +297,7 @@ Partial Public Class Frm_COMMCenter
         End Try
     End Sub
     Private Sub OnUdpDataReceived(ByVal client As String, ByVal param As String)
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetReceived), client, param)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetReceived), client, param)
 
         If _isConnected Then '串口转网络
             SendToSerial(param)
@@ -307,7 +307,7 @@ Partial Public Class Frm_COMMCenter
     End Sub
 
     Private Sub OnUdpDataSent(ByVal client As String, ByVal success As Boolean, ByVal param As String)
-        Me.BeginInvoke(New TCPServerReceivedDeledge(AddressOf AppendNetSent), client, param)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetSent), client, param)
     End Sub
 
     Private Sub OpenSerialPort(ByVal param As String) '连接串口
@@ -367,20 +367,20 @@ Partial Public Class Frm_COMMCenter
                 AddHandler _serialHandler.dataSend, AddressOf OnSerialDataSent
                 AddHandler _serialHandler.ErrorPro, AddressOf OnSerialError
 
-                BeginInvoke(New showDeledge(AddressOf AppendLog), StringTable.GetString(1524) & _serialPort.PortName & StringTable.GetString(1528))
+                BeginInvoke(New showDelegate(AddressOf AppendLog), StringTable.GetString(1524) & _serialPort.PortName & StringTable.GetString(1528))
             Catch ex As Exception
                 NativeMethods.AppendLog(StringTable.GetString(1532) & ex.Message)
 
-                BeginInvoke(New showDeledge(AddressOf AppendLog), ex.Message)
+                BeginInvoke(New showDelegate(AddressOf AppendLog), ex.Message)
 
                 ' Any failure while opening hands off to OnSerialError, which waits 2 seconds and
                 ' reopens the port while the run button shows the running label.
-                BeginInvoke(New showDeledge(AddressOf OnSerialError), "")
+                BeginInvoke(New showDelegate(AddressOf OnSerialError), "")
             End Try
         End If
     End Sub
     Private Sub OnSerialDataReceived(ByVal client As commSerial, ByVal param As String)
-        Me.BeginInvoke(New showDeledge(AddressOf AppendComReceived), param)
+        Me.BeginInvoke(New showDelegate(AddressOf AppendComReceived), param)
         ' Serial data is forwarded to the network only while the bridge is running. It is always
         ' shown in the receive view.
         If _isRunning Then
@@ -389,17 +389,17 @@ Partial Public Class Frm_COMMCenter
     End Sub
     Private Sub OnSerialDataSent(ByVal client As commSerial, ByVal param As String)
         ' Sent serial data updates the transmit counters and the log through AppendSerialText.
-        Me.BeginInvoke(New showDeledge(AddressOf AppendSerialText), param)
+        Me.BeginInvoke(New showDelegate(AddressOf AppendSerialText), param)
     End Sub
 
     Private Sub OnSerialError(ByVal [as] As String)
         If StringTable.GetFlag(124) Then
             Try
                 If btn_run.InvokeRequired Then
-                    Dim d As New showDeledge(AddressOf OnSerialError)
+                    Dim d As New showDelegate(AddressOf OnSerialError)
                     Me.Invoke(d, New Object() {[as]})
                 Else
-                    BeginInvoke(New showDeledge(AddressOf AppendLog), [as])
+                    BeginInvoke(New showDelegate(AddressOf AppendLog), [as])
 
                     StopSerialPort()
 
@@ -413,7 +413,7 @@ Partial Public Class Frm_COMMCenter
             Catch ex As Exception
                 NativeMethods.AppendLog(StringTable.GetString(1540) & ex.Message)
 
-                BeginInvoke(New showDeledge(AddressOf AppendLog), ex.Message)
+                BeginInvoke(New showDelegate(AddressOf AppendLog), ex.Message)
             End Try
         End If
     End Sub
@@ -423,7 +423,7 @@ Partial Public Class Frm_COMMCenter
             Try
                 '发送到串口
                 If Me.InvokeRequired Then
-                    Dim d As New showDeledge(AddressOf SendToSerial)
+                    Dim d As New showDelegate(AddressOf SendToSerial)
                     ' Invoke is synchronous, so the network receive thread waits until the serial
                     ' write has run on the UI thread.
                     Me.Invoke(d, New Object() {param})
@@ -433,7 +433,7 @@ Partial Public Class Frm_COMMCenter
             Catch ex As Exception
                 NativeMethods.AppendLog(StringTable.GetString(1544) & ex.Message)
 
-                BeginInvoke(New showDeledge(AddressOf AppendLog), ex.Message)
+                BeginInvoke(New showDelegate(AddressOf AppendLog), ex.Message)
             End Try
         End If
     End Sub
@@ -446,7 +446,7 @@ Partial Public Class Frm_COMMCenter
         txt_nettx.Tag = ""
         Try
             If Me.InvokeRequired Then
-                Dim d As New showDeledge(AddressOf SendToNetwork)
+                Dim d As New showDelegate(AddressOf SendToNetwork)
                 Me.Invoke(d, New Object() {param})
             Else
                 ' net_type is lowercased before matching. Any type that matches none of the cases
@@ -499,7 +499,7 @@ Partial Public Class Frm_COMMCenter
         Catch ex As Exception
             NativeMethods.AppendLog(StringTable.GetString(1564) & ex.Message)
 
-            BeginInvoke(New showDeledge(AddressOf AppendLog), ex.Message)
+            BeginInvoke(New showDelegate(AddressOf AppendLog), ex.Message)
         End Try
     End Sub
 #End Region
