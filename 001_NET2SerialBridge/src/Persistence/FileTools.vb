@@ -44,15 +44,15 @@ Public Module FileTools
 
             Try
 
-                Dim Viri As System.Xml.XmlNode
-                Viri = _document.SelectSingleNode("SessionOptions")
-                Dim PressButton1 As System.Xml.XmlNode
+                Dim rootNode As System.Xml.XmlNode
+                rootNode = _document.SelectSingleNode("SessionOptions")
+                Dim sectionNode As System.Xml.XmlNode
                 ' Section and key are used as XPath expressions, so they must be valid element
                 ' names.
-                PressButton1 = Viri.SelectSingleNode(section)
-                Dim Pressbutton2 As System.Xml.XmlNode
-                Pressbutton2 = PressButton1.SelectSingleNode(key)
-                value = Pressbutton2.InnerText.ToString
+                sectionNode = rootNode.SelectSingleNode(section)
+                Dim keyNode As System.Xml.XmlNode
+                keyNode = sectionNode.SelectSingleNode(key)
+                value = keyNode.InnerText
 
             Catch ex As Exception
                 If ex.Message.ToLower = "object reference not set to an instance of an object." Or
