@@ -15,15 +15,15 @@ Public Module NativeMethods
     Private Const SpiSetWorkArea As Integer = 47
     Private Const SpiGetWorkArea As Integer = 48
 
-    Public Declare Function CreateMutex Lib "coredll.dll" Alias "CreateMutex" (ByVal p0 As IntPtr, ByVal p1 As Boolean, ByVal p2 As String) As IntPtr
-    Public Declare Function ReleaseMutex Lib "coredll.dll" Alias "ReleaseMutex" (ByVal p0 As IntPtr) As Boolean
-    Public Declare Function GetLocalTime Lib "coredll.dll" Alias "GetLocalTime" (ByRef p0 As SystemTime) As Boolean
-    Declare Function ShowWindow Lib "coredll.dll" Alias "ShowWindow" (ByVal p0 As IntPtr, ByVal p1 As Int32) As Int32
-    Public Declare Function ShowWindow Lib "user32" Alias "ShowWindow" (ByVal p0 As Integer, ByVal p1 As Integer) As Integer
-    Declare Function SetForegroundWindowA Lib "user32" Alias "SetForegroundWindowA" (ByVal p0 As Int32) As Int32
-    Declare Function SetForegroundWindow Lib "coredll.dll" Alias "SetForegroundWindow" (ByVal p0 As IntPtr) As Int32
-    Public Declare Function SystemParametersInfo Lib "coredll.dll" Alias "SystemParametersInfo" (ByVal p0 As Int32, ByVal p1 As Int32, ByRef p2 As System.Drawing.Rectangle, ByVal p3 As Int32) As Int32
-    Public Declare Function FindWindow Lib "coredll.dll" Alias "FindWindow" (ByVal p0 As String, ByVal p1 As String) As IntPtr
+    Public Declare Function CreateMutex Lib "coredll.dll" Alias "CreateMutex" (ByVal lpMutexAttributes As IntPtr, ByVal bInitialOwner As Boolean, ByVal lpName As String) As IntPtr
+    Public Declare Function ReleaseMutex Lib "coredll.dll" Alias "ReleaseMutex" (ByVal hMutex As IntPtr) As Boolean
+    Public Declare Function GetLocalTime Lib "coredll.dll" Alias "GetLocalTime" (ByRef lpSystemTime As SystemTime) As Boolean
+    Declare Function ShowWindow Lib "coredll.dll" Alias "ShowWindow" (ByVal hWnd As IntPtr, ByVal nCmdShow As Int32) As Int32
+    Public Declare Function ShowWindow Lib "user32" Alias "ShowWindow" (ByVal hWnd As Integer, ByVal nCmdShow As Integer) As Integer
+    Declare Function SetForegroundWindowA Lib "user32" Alias "SetForegroundWindowA" (ByVal hWnd As Int32) As Int32
+    Declare Function SetForegroundWindow Lib "coredll.dll" Alias "SetForegroundWindow" (ByVal hWnd As IntPtr) As Int32
+    Public Declare Function SystemParametersInfo Lib "coredll.dll" Alias "SystemParametersInfo" (ByVal uiAction As Int32, ByVal uiParam As Int32, ByRef pvParam As System.Drawing.Rectangle, ByVal fWinIni As Int32) As Int32
+    Public Declare Function FindWindow Lib "coredll.dll" Alias "FindWindow" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
 
     ''' <summary>
     ''' Field order and types follow the native SYSTEMTIME layout of eight 16-bit fields, so
@@ -71,7 +71,7 @@ Public Module NativeMethods
             result = handle <> IntPtr.Zero AndAlso Runtime.InteropServices.Marshal.GetLastWin32Error() = ErrorAlreadyExists
 
         Catch ex As Exception
-            FeatureFlags.StartupModule._isInitialized = False
+            FeatureFlags.StartupModule._isWindowsCe = False
         End Try
 
         Return result
@@ -116,9 +116,8 @@ Public Module NativeMethods
 
     Public Function GetAppDirectory() As String
         Dim directory As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
-        ' The "file:\" prefix (Windows) or "file:" prefix (Mono) is stripped only while the startup
-        ' flag is not set.
-        If Not FeatureFlags.StartupModule._isInitialized Then directory = directory.Replace("file:\", "").Replace("file:", "")
+        ' The "file:\" prefix (Windows) or "file:" prefix (Mono) is stripped only off Windows CE.
+        If Not FeatureFlags.StartupModule._isWindowsCe Then directory = directory.Replace("file:\", "").Replace("file:", "")
         Return directory
 
     End Function
@@ -142,7 +141,7 @@ Public Module NativeMethods
             Loop Until stream.CanWrite
 
             ' The date and timestamp are joined with no separator between them.
-            message = System.DateTime.Today.ToString("dd/MM/yyyy") & GetTimeStamp().ToString & ":" & message & vbCrLf
+            message = System.DateTime.Today.ToString("dd/MM/yyyy") & GetTimeStamp() & ":" & message & vbCrLf
             Dim bytes() As Byte = System.Text.Encoding.Default.GetBytes(message)
             stream.Write(bytes, 0, bytes.Length)
             stream.Flush()

@@ -9,7 +9,7 @@ Public Module StartupModule
     ''' True on a Windows CE device. CreateInstanceMutex sets it False where coredll is missing,
     ''' which is the desktop path: no tray icon, and GetAppDirectory strips the "file:" prefix.
     ''' </summary>
-    Public _isInitialized As Boolean = True
+    Public _isWindowsCe As Boolean = True
 
     Public Sub Main()
         ' A second instance ends here.

@@ -142,7 +142,7 @@ Partial Public Class Frm_COMMCenter
             End If
             ' When this flag is false, _trayIcon stays Nothing. Tray calls then throw, and the Try
             ' blocks catch and log them.
-            If FeatureFlags.StartupModule._isInitialized Then _trayIcon = New NotifyClient.NotifyIcon()
+            If FeatureFlags.StartupModule._isWindowsCe Then _trayIcon = New NotifyClient.NotifyIcon()
 
         Catch ex As System.Exception
             AppHost.NativeMethods.AppendLog("加载主窗口出错：" & ex.Message)
