@@ -43,11 +43,11 @@ Partial Public Class Frm_COMMCenter
 
 #Region " Private Methods "
 
-    Private Sub SendWindowCommand()
+    Private Sub MinimizeWindow()
         Try
             AppHost.NativeMethods.ShowWindow(Me.Handle.ToInt32(), 2)
         Catch ex As System.Exception
-            AppHost.NativeMethods.AppendLog("" & ex.Message)
+            AppHost.NativeMethods.AppendLog(ex.Message)
         End Try
     End Sub
 
@@ -59,7 +59,7 @@ Partial Public Class Frm_COMMCenter
             AppHost.NativeMethods.ShowWindow(Me.Handle, 5)
             AppHost.NativeMethods.SetForegroundWindow(Me.Handle)
         Catch ex As System.Exception
-            AppHost.NativeMethods.AppendLog("" & ex.Message)
+            AppHost.NativeMethods.AppendLog(ex.Message)
         End Try
     End Sub
 
@@ -112,7 +112,7 @@ Partial Public Class Frm_COMMCenter
         If Me.Tag = 1 Then Exit Sub
         ToggleSerialSendPanel(sender, Nothing)
     End Sub
-    Private Sub OnNetSendMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles chk_net.CheckStateChanged
+    Private Sub chk_net_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chk_net.CheckStateChanged
         If Me.Tag = 1 Then Exit Sub
         ToggleNetSendPanel(sender, Nothing)
     End Sub
@@ -198,11 +198,11 @@ Partial Public Class Frm_COMMCenter
 
 #Region " 菜单事件 "
 
-    Private Sub HandleBtCommand(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_f_load.Click
+    Private Sub OnLoadClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_f_load.Click
         LoadSettings()
     End Sub
 
-    Private Sub HandleBsCommand(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_f_save.Click
+    Private Sub OnSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_f_save.Click
         SaveSettings()
     End Sub
 
@@ -210,7 +210,7 @@ Partial Public Class Frm_COMMCenter
 
 #Region " 视图菜单 "
 
-    Private Sub OnComTxMenuClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_comtx.CheckStateChanged
+    Private Sub chk_comtx_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_comtx.CheckStateChanged
         ' The same Tag guard applies as for the other mirrored checkboxes. A user click toggles
         ' the menu item, which then sets this checkbox back under Tag = 1.
         If Me.Tag = 1 Then Exit Sub
@@ -218,22 +218,22 @@ Partial Public Class Frm_COMMCenter
 
     End Sub
 
-    Private Sub OnComRxMenuClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_comrx.CheckStateChanged
+    Private Sub chk_comrx_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_comrx.CheckStateChanged
         If Me.Tag = 1 Then Exit Sub
         ToggleComReceiveView(sender, e)
     End Sub
 
-    Private Sub OnNetRxMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles chk_netrx.CheckStateChanged
+    Private Sub chk_netrx_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chk_netrx.CheckStateChanged
         If Me.Tag = 1 Then Exit Sub
         ToggleNetReceiveView(sender, e)
     End Sub
 
-    Private Sub OnNetTxMenuClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_nettx.CheckStateChanged
+    Private Sub chk_nettx_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_nettx.CheckStateChanged
         If Me.Tag = 1 Then Exit Sub
         ToggleNetSendView(sender, e)
     End Sub
 
-    Private Sub OnLogMenuClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_log.CheckStateChanged
+    Private Sub chk_log_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_log.CheckStateChanged
         If Me.Tag = 1 Then Exit Sub
         ToggleLogView(sender, e)
     End Sub
@@ -304,7 +304,7 @@ Partial Public Class Frm_COMMCenter
         ShowTrayIcon()
     End Sub
 
-    Private Sub OnRunButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MI_o_start.Click
+    Private Sub OnStartMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MI_o_start.Click
         ToggleRunState(btn_run, Nothing)
     End Sub
     Private Sub OnExitClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MI_f_exit.Click
@@ -389,7 +389,7 @@ Partial Public Class Frm_COMMCenter
     ''' while chk_comSendTime is checked. The timer is disabled first so the new interval and the
     ''' send happen without another tick firing.
     ''' </summary>
-    Private Sub ConfigureComSendTimer(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerCom.Tick
+    Private Sub TimerCom_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerCom.Tick
         Me.TimerCom.Enabled = False
         ' Prefixing "0" makes empty text read as 0, and "250" still reads as 250. Val stops at the
         ' first non-numeric character, so "100ms" gives 100. Timer.Interval accepts only values of
@@ -400,7 +400,7 @@ Partial Public Class Frm_COMMCenter
 
     End Sub
 
-    Private Sub ConfigureNetSendTimer(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerNET.Tick
+    Private Sub TimerNET_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerNET.Tick
         Me.TimerNET.Enabled = False
         ' This parses the text the same way as the serial timer: empty gives 0, "0250" gives 250,
         ' and the interval must be 1 or more, else it stays as it was.
@@ -423,12 +423,12 @@ Partial Public Class Frm_COMMCenter
     ''' A click runs the tick handler directly: it sends once and arms the timer if repeat sending
     ''' is checked.
     ''' </summary>
-    Private Sub OnComSendTimerTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_comSend.Click
-        ConfigureComSendTimer(sender, Nothing)
+    Private Sub btn_comSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_comSend.Click
+        TimerCom_Tick(sender, Nothing)
     End Sub
 
-    Private Sub OnNetSendTimerTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_netSend.Click
-        ConfigureNetSendTimer(sender, Nothing)
+    Private Sub btn_netSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_netSend.Click
+        TimerNET_Tick(sender, Nothing)
     End Sub
 
 #End Region
@@ -436,7 +436,7 @@ Partial Public Class Frm_COMMCenter
 
 #Region "帮助"
 
-    Private Sub ShowSettingsDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_h_active.Click
+    Private Sub ShowRegisterDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_h_active.Click
         My.Forms.Frm_Register.ShowDialog()
 
     End Sub
