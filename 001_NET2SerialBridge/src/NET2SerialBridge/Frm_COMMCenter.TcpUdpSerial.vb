@@ -15,14 +15,13 @@ Partial Public Class Frm_COMMCenter
     ''' Counts one transmitted serial message and, when logging is enabled, adds it to the serial
     ''' text box. It may be called from any thread and marshals itself onto the UI thread first.
     ''' </summary>
-    Private Sub AppendSerialText(ByVal [as] As String)
+    Private Sub AppendSerialText(ByVal msg As String)
         If StringTable.GetFlag(88) Then
             Exit Sub
         End If
 
         If txt_comtx.InvokeRequired Then
-            Dim d As New showDelegate(AddressOf AppendSerialText)
-            Me.Invoke(d, New Object() {[as]})
+            Me.Invoke(New showDelegate(AddressOf AppendSerialText), msg)
         Else
             ' The counters are reset once they pass their limits, so the displayed totals wrap
             ' instead of growing without bound.
@@ -35,7 +34,7 @@ Partial Public Class Frm_COMMCenter
             txt_comtxCou.Text = (Integer.Parse(StringTable.GetString(1384) & txt_comtxCou.Text) + 1)
             ' The length counter adds bytes under Encoding.Default, the system ANSI code page, not
             ' characters. For example, "AB" adds 2 under a single-byte code page.
-            txt_comtxLen.Text = (Long.Parse(StringTable.GetString(1388) & txt_comtxLen.Text) + Encoding.Default.GetBytes([as]).Length)
+            txt_comtxLen.Text = (Long.Parse(StringTable.GetString(1388) & txt_comtxLen.Text) + Encoding.Default.GetBytes(msg).Length)
 
             If chk_comtx.Checked = True Then
                 ' The box is cleared before it grows past 15000 characters. Entries are prepended,
@@ -43,7 +42,7 @@ Partial Public Class Frm_COMMCenter
                 If txt_comtx.TextLength > 15000 Then
                     txt_comtx.Text = ""
                 End If
-                txt_comtx.Text = NativeMethods.GetTimeStamp().ToString & StringTable.GetString(1392) & FormatData([as], seri_viewHEX.Checked) & StringTable.GetString(1396) & txt_comtx.Text
+                txt_comtx.Text = NativeMethods.GetTimeStamp() & StringTable.GetString(1392) & FormatData(msg, seri_viewHEX.Checked) & StringTable.GetString(1396) & txt_comtx.Text
 
             End If
         End If
@@ -89,17 +88,17 @@ Partial Public Class Frm_COMMCenter
                 Do
                     Dim tc As Net.Sockets.TcpClient = Listener.AcceptTcpClient()
                     Try
-                        Dim SerCli As New commTCPServer(tc, Me)
+                        Dim remoteClient As New commTCPServer(tc, Me)
 
-                        AddHandler SerCli.dataReceived, AddressOf OnTcpServerDataReceived
-                        AddHandler SerCli.dataSend, AddressOf OnTcpServerDataSent
+                        AddHandler remoteClient.dataReceived, AddressOf OnTcpServerDataReceived
+                        AddHandler remoteClient.dataSend, AddressOf OnTcpServerDataSent
 
-                        AddHandler SerCli.removeClient, AddressOf TCPServer_removeClient
-                        _tcpServers.Add(SerCli)
+                        AddHandler remoteClient.removeClient, AddressOf TCPServer_removeClient
+                        _tcpServers.Add(remoteClient)
 
                         ' Invoke is synchronous, so the list is refreshed on the UI thread before the
                         ' next client is accepted.
-                        Invoke(New Action(Of String)(AddressOf RefreshClientList2), New Object() {""})
+                        Invoke(New Action(Of String)(AddressOf RefreshTcpClientList), "")
 
                         BeginInvoke(New showDelegate(AddressOf AppendLog), StringTable.GetString(1416) & tc.Client.RemoteEndPoint.ToString & StringTable.GetString(1420))
                     Catch ex As Exception
@@ -114,11 +113,10 @@ Partial Public Class Frm_COMMCenter
     ''' Rebuilds the list with a header line that shows the client count, then one line per remote
     ''' endpoint.
     ''' </summary>
-    Private Sub RefreshClientList2(ByVal msg As String)
+    Private Sub RefreshTcpClientList(ByVal msg As String)
         If StringTable.GetFlag(100) Then
             If lst_clients.InvokeRequired Then
-                Dim d As New showDelegate(AddressOf RefreshClientList2)
-                Me.Invoke(d, New Object() {msg})
+                Me.Invoke(New showDelegate(AddressOf RefreshTcpClientList), msg)
             Else
                 lst_clients.Items.Clear()
                 ' Clearing the list drops any selection, so the index goes back to -1.
@@ -148,24 +146,24 @@ Partial Public Class Frm_COMMCenter
             Catch ex As Exception
                 NativeMethods.AppendLog(StringTable.GetString(1432) & ex.Message)
             End Try
-            Invoke(New Action(Of String)(AddressOf RefreshClientList2), New Object() {""})
+            Invoke(New Action(Of String)(AddressOf RefreshTcpClientList), "")
         End If
     End Sub
 
-    Private Sub OnTcpServerDataReceived(ByVal client As String, ByVal param As String)
-        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetReceived), client, param)
+    Private Sub OnTcpServerDataReceived(ByVal remoteEndPoint As String, ByVal receiveData As String)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetReceived), remoteEndPoint, receiveData)
 
         ' The serial link takes precedence. Data goes back out to the network only when the serial
         ' side is not connected.
         If _isConnected Then '串口转网络
-            SendToSerial(param)
+            SendToSerial(receiveData)
         ElseIf _isSending Then '网络相互转发
-            SendToNetwork(param)
+            SendToNetwork(receiveData)
         End If
     End Sub
 
-    Private Sub OnTcpServerDataSent(ByVal client As String, ByVal param As String)
-        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetSent), client, param)
+    Private Sub OnTcpServerDataSent(ByVal remoteEndPoint As String, ByVal sendData As String)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetSent), remoteEndPoint, sendData)
     End Sub
 
 
@@ -176,17 +174,16 @@ Partial Public Class Frm_COMMCenter
     ''' Recovers from a TCP client failure. It stops the session, waits 2 seconds on the UI thread,
     ''' and reconnects only if the run button still shows the running label.
     ''' </summary>
-    Private Sub OnTcpClientError(ByVal [as] As String)
+    Private Sub OnTcpClientError(ByVal msg As String)
         If StringTable.GetFlag(108) Then
             Exit Sub
         End If
 
         Try
             If btn_run.InvokeRequired Then
-                Dim d As New showDelegate(AddressOf OnTcpClientError)
-                Me.Invoke(d, New Object() {[as]})
+                Me.Invoke(New showDelegate(AddressOf OnTcpClientError), msg)
             Else
-                BeginInvoke(New showDelegate(AddressOf AppendLog), [as])
+                BeginInvoke(New showDelegate(AddressOf AppendLog), msg)
                 StopPeerSession()
                 System.Windows.Forms.Application.DoEvents()
                 ' This sleep blocks the UI thread for 2 seconds. DoEvents runs first so pending UI
@@ -243,44 +240,44 @@ Partial Public Class Frm_COMMCenter
         End If
     End Sub
 
-    Private Sub OnTcpClientDataReceived(ByVal client As String, ByVal param As String)
-        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetReceived), client, param)
+    Private Sub OnTcpClientDataReceived(ByVal remoteEndPoint As String, ByVal receiveData As String)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetReceived), remoteEndPoint, receiveData)
 
         If _isConnected Then '串口转网络
-            SendToSerial(param)
+            SendToSerial(receiveData)
         ElseIf _isSending Then '网络相互转发
-            SendToNetwork(param)
+            SendToNetwork(receiveData)
         End If
     End Sub
 
-    Private Sub OnTcpClientDataSent(ByVal client As String, ByVal success As Boolean, ByVal param As String)
-        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetSent), client, param)
+    Private Sub OnTcpClientDataSent(ByVal remoteEndPoint As String, ByVal success As Boolean, ByVal sendData As String)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetSent), remoteEndPoint, sendData)
     End Sub
 
     Private Sub StartUdp()
         If StringTable.GetFlag(116) Then
             Exit Sub
         End If
-        Dim BRO_SENDEP As System.Net.IPEndPoint = Nothing
-        Dim BRO_REMOTEEP As System.Net.IPEndPoint = Nothing
+        Dim localEndPoint As System.Net.IPEndPoint = Nothing
+        Dim remoteEndPoint As System.Net.IPEndPoint = Nothing
         ' Both endpoints are built only together with a new UdpClient. The receive side uses the
         ' local address with the same port number as the remote side.
         If _udpClient Is Nothing Then
             _udpClient = New Net.Sockets.UdpClient
-            BRO_REMOTEEP = New Net.IPEndPoint(Net.IPAddress.Parse(net_ip.Text), Integer.Parse(StringTable.GetString(1464) & net_port.Text))
-            BRO_SENDEP = New Net.IPEndPoint(Net.IPAddress.Parse(NetworkInfo.GetLocalIpAddress()), Integer.Parse(StringTable.GetString(1468) & net_port.Text))
+            remoteEndPoint = New Net.IPEndPoint(Net.IPAddress.Parse(net_ip.Text), Integer.Parse(StringTable.GetString(1464) & net_port.Text))
+            localEndPoint = New Net.IPEndPoint(Net.IPAddress.Parse(NetworkInfo.GetLocalIpAddress()), Integer.Parse(StringTable.GetString(1468) & net_port.Text))
         End If
         Try
             System.Windows.Forms.Application.DoEvents()
-            _udpHandler = New commUDP(_udpClient, Me, BRO_REMOTEEP, BRO_SENDEP)
+            _udpHandler = New commUDP(_udpClient, Me, remoteEndPoint, localEndPoint)
             AddHandler _udpHandler.dataReceived, AddressOf OnUdpDataReceived
             AddHandler _udpHandler.dataSend, AddressOf OnUdpDataSent
             AddHandler _udpHandler.ErrorPro, AddressOf AppendLog
 
-            BeginInvoke(New showDelegate(AddressOf AppendLog), StringTable.GetString(1472) & BRO_REMOTEEP.ToString & StringTable.GetString(1476) & BRO_SENDEP.ToString & StringTable.GetString(1480) & net_type.Text)
+            BeginInvoke(New showDelegate(AddressOf AppendLog), StringTable.GetString(1472) & remoteEndPoint.ToString & StringTable.GetString(1476) & localEndPoint.ToString & StringTable.GetString(1480) & net_type.Text)
 
             lst_clients.Items.Clear()
-            lst_clients.Items.Add(BRO_SENDEP.ToString)
+            lst_clients.Items.Add(localEndPoint.ToString)
         Catch ex As Exception
             NativeMethods.AppendLog(StringTable.GetString(1484) & ex.Message)
 
@@ -296,18 +293,18 @@ Partial Public Class Frm_COMMCenter
             End If
         End Try
     End Sub
-    Private Sub OnUdpDataReceived(ByVal client As String, ByVal param As String)
-        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetReceived), client, param)
+    Private Sub OnUdpDataReceived(ByVal remoteEndPoint As String, ByVal receiveData As String)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetReceived), remoteEndPoint, receiveData)
 
         If _isConnected Then '串口转网络
-            SendToSerial(param)
+            SendToSerial(receiveData)
         ElseIf _isSending Then '网络相互转发
-            SendToNetwork(param)
+            SendToNetwork(receiveData)
         End If
     End Sub
 
-    Private Sub OnUdpDataSent(ByVal client As String, ByVal success As Boolean, ByVal param As String)
-        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetSent), client, param)
+    Private Sub OnUdpDataSent(ByVal remoteEndPoint As String, ByVal success As Boolean, ByVal sendData As String)
+        Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf AppendNetSent), remoteEndPoint, sendData)
     End Sub
 
     Private Sub OpenSerialPort(ByVal param As String) '连接串口
@@ -379,27 +376,26 @@ Partial Public Class Frm_COMMCenter
             End Try
         End If
     End Sub
-    Private Sub OnSerialDataReceived(ByVal client As commSerial, ByVal param As String)
-        Me.BeginInvoke(New showDelegate(AddressOf AppendComReceived), param)
+    Private Sub OnSerialDataReceived(ByVal client As commSerial, ByVal receiveData As String)
+        Me.BeginInvoke(New showDelegate(AddressOf AppendComReceived), receiveData)
         ' Serial data is forwarded to the network only while the bridge is running. It is always
         ' shown in the receive view.
         If _isRunning Then
-            SendToNetwork(param)
+            SendToNetwork(receiveData)
         End If
     End Sub
-    Private Sub OnSerialDataSent(ByVal client As commSerial, ByVal param As String)
+    Private Sub OnSerialDataSent(ByVal client As commSerial, ByVal sendData As String)
         ' Sent serial data updates the transmit counters and the log through AppendSerialText.
-        Me.BeginInvoke(New showDelegate(AddressOf AppendSerialText), param)
+        Me.BeginInvoke(New showDelegate(AddressOf AppendSerialText), sendData)
     End Sub
 
-    Private Sub OnSerialError(ByVal [as] As String)
+    Private Sub OnSerialError(ByVal msg As String)
         If StringTable.GetFlag(124) Then
             Try
                 If btn_run.InvokeRequired Then
-                    Dim d As New showDelegate(AddressOf OnSerialError)
-                    Me.Invoke(d, New Object() {[as]})
+                    Me.Invoke(New showDelegate(AddressOf OnSerialError), msg)
                 Else
-                    BeginInvoke(New showDelegate(AddressOf AppendLog), [as])
+                    BeginInvoke(New showDelegate(AddressOf AppendLog), msg)
 
                     StopSerialPort()
 
@@ -418,17 +414,16 @@ Partial Public Class Frm_COMMCenter
         End If
     End Sub
 
-    Private Sub SendToSerial(ByVal param As String)
+    Private Sub SendToSerial(ByVal data As String)
         If StringTable.GetFlag(128) Then
             Try
                 '发送到串口
                 If Me.InvokeRequired Then
-                    Dim d As New showDelegate(AddressOf SendToSerial)
                     ' Invoke is synchronous, so the network receive thread waits until the serial
                     ' write has run on the UI thread.
-                    Me.Invoke(d, New Object() {param})
+                    Me.Invoke(New showDelegate(AddressOf SendToSerial), data)
                 Else
-                    _serialHandler.SendMessage(param)
+                    _serialHandler.SendMessage(data)
                 End If
             Catch ex As Exception
                 NativeMethods.AppendLog(StringTable.GetString(1544) & ex.Message)
@@ -438,7 +433,7 @@ Partial Public Class Frm_COMMCenter
         End If
     End Sub
 
-    Private Sub SendToNetwork(ByVal param As String)
+    Private Sub SendToNetwork(ByVal data As String)
         If StringTable.GetFlag(132) Then
             Return
         End If
@@ -446,8 +441,7 @@ Partial Public Class Frm_COMMCenter
         txt_nettx.Tag = ""
         Try
             If Me.InvokeRequired Then
-                Dim d As New showDelegate(AddressOf SendToNetwork)
-                Me.Invoke(d, New Object() {param})
+                Me.Invoke(New showDelegate(AddressOf SendToNetwork), data)
             Else
                 ' net_type is lowercased before matching. Any type that matches none of the cases
                 ' is sent over UDP.
@@ -461,38 +455,35 @@ Partial Public Class Frm_COMMCenter
                                 ' Null entries in the list are skipped rather than treated as
                                 ' errors.
                                 If Not _tcpServers.Item(i) Is Nothing Then
-                                    _tcpServers.Item(i).SendMessage(param)
+                                    _tcpServers.Item(i).SendMessage(data)
                                 End If
                             Next
                         Else
                             If Not _tcpServers.Item(_selectedClientIndex) Is Nothing Then
-                                _tcpServers.Item(_selectedClientIndex).SendMessage(param)
+                                _tcpServers.Item(_selectedClientIndex).SendMessage(data)
                             End If
                         End If
 
                     Case StringTable.GetString(1552)
-                        Dim tc As commTCPClient = _tcpClientHandler
-                        tc.SendMessage(param)
+                        _tcpClientHandler.SendMessage(data)
                     Case StringTable.GetString(1556)
                         If _selectedClientIndex < 0 Then
                             For i As Integer = 0 To _socketServers.Count - 1
                                 If Not _socketServers.Item(i) Is Nothing Then
-                                    _socketServers.Item(i).SendMessage(param)
+                                    _socketServers.Item(i).SendMessage(data)
                                 End If
                             Next
                         Else
                             ' The same selection index is applied to the socket server list.
                             If Not _socketServers.Item(_selectedClientIndex) Is Nothing Then
 
-                                _socketServers.Item(_selectedClientIndex).SendMessage(param)
+                                _socketServers.Item(_selectedClientIndex).SendMessage(data)
                             End If
                         End If
                     Case StringTable.GetString(1560)
-                        Dim tc As commSocketClient = _socketClientHandler
-                        tc.SendMessage(param)
+                        _socketClientHandler.SendMessage(data)
                     Case Else
-                        Dim tc As commUDP = _udpHandler
-                        tc.SendMessage(param)
+                        _udpHandler.SendMessage(data)
                 End Select
             End If
 
