@@ -1,5 +1,3 @@
-Imports NET2SerialBridge.communication
-
 Namespace NET2SerialBridge
 Partial Public Class Frm_COMMCenter
     Inherits System.Windows.Forms.Form
@@ -40,15 +38,15 @@ Partial Public Class Frm_COMMCenter
             Do
                 client = SocListener.Accept()
                 Try
-                    Dim remotehnd As New commSocketServer(client, Me)
-                    AddHandler remotehnd.dataReceived, AddressOf OnDataReceived
-                    AddHandler remotehnd.dataSend, AddressOf OnDataSent
-                    AddHandler remotehnd.removeClient, AddressOf SocServer_removeClient
+                    Dim remoteClient As New commSocketServer(client, Me)
+                    AddHandler remoteClient.dataReceived, AddressOf OnDataReceived
+                    AddHandler remoteClient.dataSend, AddressOf OnDataSent
+                    AddHandler remoteClient.removeClient, AddressOf SocServer_removeClient
 
-                    _socketServers.Add(remotehnd) '保存到管理列表
+                    _socketServers.Add(remoteClient) '保存到管理列表
                     ' Invoke blocks this thread until the list is redrawn, so the new client is shown
                     ' before the next Accept.
-                    Me.Invoke(New Action(Of String)(AddressOf RefreshClientList), "")
+                    Me.Invoke(New Action(Of String)(AddressOf RefreshSocketClientList), "")
                     Me.BeginInvoke(New showDelegate(AddressOf AppendLog), "新的TCPIP客户端" + client.RemoteEndPoint.ToString() + "连接上来了")
                 Catch exp As Exception
                     AppHost.NativeMethods.AppendLog(exp.Message)
@@ -62,9 +60,9 @@ Partial Public Class Frm_COMMCenter
         End Try
     End Sub
     '更新客户端列表
-    Private Sub RefreshClientList(ByVal msg As String)
+    Private Sub RefreshSocketClientList(ByVal msg As String)
         If lst_clients.InvokeRequired Then
-            Me.Invoke(New showDelegate(AddressOf RefreshClientList), msg)
+            Me.Invoke(New showDelegate(AddressOf RefreshSocketClientList), msg)
         Else
             lst_clients.Items.Clear()
             ' The rows are rebuilt, so any stored selection index no longer points at the same
@@ -96,7 +94,7 @@ Partial Public Class Frm_COMMCenter
             AppHost.NativeMethods.AppendLog("removeClient err" + exp.Message)
         Finally
             ' The list is refreshed even when the removal throws.
-            Me.Invoke(New Action(Of String)(AddressOf RefreshClientList), "") '更新客户端列表
+            Me.Invoke(New Action(Of String)(AddressOf RefreshSocketClientList), "") '更新客户端列表
         End Try
     End Sub
 
@@ -144,7 +142,7 @@ Partial Public Class Frm_COMMCenter
                 ConnectClient()
             End If
         Catch exp As Exception
-            AppHost.NativeMethods.AppendLog("" + exp.Message)
+            AppHost.NativeMethods.AppendLog(exp.Message)
             Me.BeginInvoke(New showDelegate(AddressOf AppendLog), exp.Message)
             Me.BeginInvoke(New showDelegate(AddressOf OnClientError), exp.Message)
         End Try
@@ -163,7 +161,7 @@ Partial Public Class Frm_COMMCenter
             ' Handlers are attached only on a new connection, so calling this while connected adds
             ' no duplicate subscriptions.
             If _socketClient.Connected = False Then
-                _socketClient.Connect(New Net.IPEndPoint(Net.IPAddress.Parse(net_ip.Text), Integer.Parse("" + net_port.Text)))
+                _socketClient.Connect(New Net.IPEndPoint(Net.IPAddress.Parse(net_ip.Text), Integer.Parse(net_port.Text)))
                 _socketClientHandler = New commSocketClient(_socketClient, Me)
                 AddHandler _socketClientHandler.dataReceived, AddressOf OnClientDataReceived
                 AddHandler _socketClientHandler.dataSend, AddressOf OnClientDataSent
@@ -192,7 +190,7 @@ Partial Public Class Frm_COMMCenter
         End If
     End Sub
 
-    Private Sub OnClientDataSent(ByVal remoteEndPoint As String, ByVal isSuccessed As Boolean, ByVal sendData As String)
+    Private Sub OnClientDataSent(ByVal remoteEndPoint As String, ByVal success As Boolean, ByVal sendData As String)
         Me.BeginInvoke(New TCPServerReceivedDelegate(AddressOf Me.AppendNetSent), remoteEndPoint, sendData)
     End Sub
 
@@ -210,7 +208,7 @@ Partial Public Class Frm_COMMCenter
                 End If
                 ' The newest line is put first. The box is emptied once it passes 15000
                 ' characters, so it holds at most about 15000 characters plus one message.
-                txt_log.Text = AppHost.NativeMethods.GetTimeStamp().ToString() + " " + msg + vbCrLf + txt_log.Text
+                txt_log.Text = AppHost.NativeMethods.GetTimeStamp() + " " + msg + vbCrLf + txt_log.Text
 
             End If
         End If
@@ -257,7 +255,7 @@ Partial Public Class Frm_COMMCenter
                     If txt_netrx.TextLength > 15000 Then '超过大小清空textbox里面的所有数据
                         txt_netrx.Text = ""
                     End If
-                    txt_netrx.Text = AppHost.NativeMethods.GetTimeStamp().ToString() + " " + FormatData(receiveData, net_viewHEX.Checked) + " [" + remoteEndPoint.ToString() + "]" + vbCrLf + txt_netrx.Text
+                    txt_netrx.Text = AppHost.NativeMethods.GetTimeStamp() + " " + FormatData(receiveData, net_viewHEX.Checked) + " [" + remoteEndPoint + "]" + vbCrLf + txt_netrx.Text
                 End If
             Catch exp As Exception
                 AppHost.NativeMethods.AppendLog("显示窗口更新问题: " + exp.Message)
@@ -293,7 +291,7 @@ Partial Public Class Frm_COMMCenter
                     If txt_nettx.TextLength > 15000 Then
                         txt_nettx.Text = ""
                     End If
-                    txt_nettx.Text = AppHost.NativeMethods.GetTimeStamp().ToString() + " " + FormatData(receiveData, net_viewHEX.Checked) + " [" + remoteEndPoint.ToString() + "]" + vbCrLf + txt_nettx.Text
+                    txt_nettx.Text = AppHost.NativeMethods.GetTimeStamp() + " " + FormatData(receiveData, net_viewHEX.Checked) + " [" + remoteEndPoint + "]" + vbCrLf + txt_nettx.Text
                 End If
             Catch exp As Exception
                 AppHost.NativeMethods.AppendLog("显示窗口更新问题: " + exp.Message)
@@ -323,7 +321,7 @@ Partial Public Class Frm_COMMCenter
                 If txt_comrx.TextLength > 15000 Then
                     txt_comrx.Text = ""
                 End If
-                txt_comrx.Text = AppHost.NativeMethods.GetTimeStamp().ToString() + " " + FormatData(msg, seri_viewHEX.Checked) + vbCrLf + txt_comrx.Text
+                txt_comrx.Text = AppHost.NativeMethods.GetTimeStamp() + " " + FormatData(msg, seri_viewHEX.Checked) + vbCrLf + txt_comrx.Text
             End If
         End If
     End Sub
