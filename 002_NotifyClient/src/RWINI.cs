@@ -40,13 +40,13 @@ namespace NotifyClient
         {
             // Append mode, so existing content is kept and the text goes at the end.
             FileStream fs=new FileStream(path,FileMode.Append);
-            StreamWriter oc1=new StreamWriter(fs,System.Text.Encoding.Default);
+            StreamWriter writer=new StreamWriter(fs,System.Text.Encoding.Default);
             // Lines end in "\r\n" on every platform, as GetValueForKeyInSection splits them.
-            oc1.NewLine = "\r\n";
-            oc1.BaseStream.Seek(0, SeekOrigin.End);
-            oc1.WriteLine(value);
-            oc1.Flush();
-            oc1.Close();
+            writer.NewLine = "\r\n";
+            writer.BaseStream.Seek(0, SeekOrigin.End);
+            writer.WriteLine(value);
+            writer.Flush();
+            writer.Close();
             fs.Close();
         }
 
@@ -54,20 +54,20 @@ namespace NotifyClient
         {
             // Rewrites the whole file, trimming every line and dropping blank ones.
             FileStream fs=new FileStream(path,FileMode.Truncate);
-             StreamWriter oc1 = new StreamWriter(fs, System.Text.Encoding.Default);
-            oc1.NewLine = "\r\n";
-            oc1.BaseStream.Seek(0, SeekOrigin.Begin);
+             StreamWriter writer = new StreamWriter(fs, System.Text.Encoding.Default);
+            writer.NewLine = "\r\n";
+            writer.BaseStream.Seek(0, SeekOrigin.Begin);
             for (int i = 0; i < value.Length;i++ )
             if(value[i].Trim()!="")
-            oc1.WriteLine(value[i].Trim());
-            oc1.Flush();
-            oc1.Close();
+            writer.WriteLine(value[i].Trim());
+            writer.Flush();
+            writer.Close();
             fs.Close();
         }
 
         private static String GetValueForKeyInSection(bool IsRead, string inSection, string inKey, string destvalue, string inPath)
         {
-            String searsection = "[" + inSection + "]";
+            String sectionHeader = "[" + inSection + "]";
             // Read text from file
             String iniStr;
             try
@@ -101,7 +101,7 @@ namespace NotifyClient
                 line = lines[i].Trim();
                 // A header matches only as an exact, case-sensitive line after trimming. Lines
                 // starting with ';' are comments.
-                if (line.Length > 0 && ';' != line[0] && searsection == line)
+                if (line.Length > 0 && ';' != line[0] && sectionHeader == line)
                 {
                     break;
                 }
@@ -115,7 +115,7 @@ namespace NotifyClient
             }
 
             i++;
-            int posti=i;
+            int afterHeader=i;
             for (; i < lines.Length; i++)
             {
                 line = lines[i].Trim();
@@ -157,9 +157,9 @@ namespace NotifyClient
             // If the key is not found, it is joined to the line right after the header. For
             // example, "[A]", "x=1" becomes "x=1\r\nkey=value". If the header is the last line,
             // the key is joined to the header itself.
-            if (posti >= lines.Length)
-                posti = lines.Length - 1;
-            lines[posti] = lines[posti]+"\r\n"+inKey + "=" + destvalue;
+            if (afterHeader >= lines.Length)
+                afterHeader = lines.Length - 1;
+            lines[afterHeader] = lines[afterHeader]+"\r\n"+inKey + "=" + destvalue;
             WriteLine(inPath,lines);
            
             return destvalue;
