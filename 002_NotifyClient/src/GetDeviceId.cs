@@ -57,7 +57,7 @@ namespace NotifyClient
                 // preset ID length, platform ID offset and platform ID length.
                 byte[] outBuff = new byte[20];
                 int retVal;
-                bool test = false;
+                bool succeeded = false;
                 int OutSize = outBuff.Length;
         
                 // The first four bytes tell the driver how large the buffer is.
@@ -66,9 +66,9 @@ namespace NotifyClient
                 retVal = 0;
                 // Retries until the call succeeds. A too-small buffer is enlarged and the call is
                 // repeated, and any other error throws.
-                while (test == false)
+                while (succeeded == false)
                     if (KernelIoControl(IOCTL_HAL_GET_DEVICEID, System.IntPtr.Zero, 0, outBuff, OutSize, ref retVal))
-                        test = true;
+                        succeeded = true;
                     else
                     {
                         lastError = Marshal.GetLastWin32Error();
